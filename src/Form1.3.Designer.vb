@@ -1,0 +1,52 @@
+Partial Class Form1
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents Label5 As Label
+    Friend WithEvents TableLayoutPanel2 As TableLayoutPanel
+    Friend WithEvents lblFolder1Title As Label
+    Friend WithEvents picSyncType As PictureBox
+    Friend WithEvents NotifyIcon1 As NotifyIcon
+    Friend WithEvents chkSyncAllInclude As CheckBox
+    Friend WithEvents inlProfiles As ImageList
+    Friend WithEvents tblLayoutFolderHeader As TableLayoutPanel
+    Friend WithEvents chkShowSkipped As CheckBox
+    Friend WithEvents tipInfo As ToolTip
+    Friend WithEvents lstProfiles As SyncListView
+    Friend WithEvents ColumnHeader13 As ColumnHeader
+    Friend WithEvents ColumnHeader14 As ColumnHeader
+    Friend WithEvents ColumnHeader15 As ColumnHeader
+    Friend WithEvents ColumnHeader16 As ColumnHeader
+    Friend WithEvents ColumnHeader17 As ColumnHeader
+    Friend WithEvents ColumnHeader18 As ColumnHeader
+    Friend WithEvents tblLayoutProfiles As TableLayoutPanel
+    Friend WithEvents SplitContainerEx1 As SplitContainerEx
+    Friend WithEvents StatusStrip1 As StatusStrip
+    Friend WithEvents lblStatus As ToolStripStatusLabel
+    Friend WithEvents pgrBarFileCopy As ToolStripProgressBar
+    Friend WithEvents pnlMain As Panel
+    Friend WithEvents ColumnHeader4 As ColumnHeader
+    Friend WithEvents mnuProfiles As ContextMenuStrip
+    Friend WithEvents ToolStripMenuItem1 As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem2 As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem3 As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem4 As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem5 As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator3 As ToolStripSeparator
+    Friend WithEvents chkShadowCopy As CheckBox
+    Friend WithEvents bgwShadowCopyInit As System.ComponentModel.BackgroundWorker
+    Friend WithEvents mnuTray As ContextMenuStrip
+    Friend WithEvents mnuTrayOpen As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator4 As ToolStripSeparator
+    Friend WithEvents mnuTraySyncAll As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator5 As ToolStripSeparator
+    Friend WithEvents mnuTrayExit As ToolStripMenuItem
+    Friend WithEvents mnuMain As ToolStrip
+    Friend WithEvents mnuMainProfileNew As ToolStripButton
+    Friend WithEvents mnuMainProfileRename As ToolStripButton
+    Friend WithEvents mnuMainProfileDelete As ToolStripButton
+    Friend WithEvents mnuMainProfileRefresh As ToolStripButton
+    Friend WithEvents mnuMainProfileBrowse As ToolStripButton
+    Friend WithEvents ToolStripSeparator6 As ToolStripSeparator
+    Friend WithEvents mnuMainSyncAll As ToolStripButton
+    Friend WithEvents mnuMainSettings As ToolStripButton
+End Class

@@ -1,0 +1,259 @@
+Imports System.ComponentModel
+Imports System.Windows.Forms
+Imports FastColoredTextBoxNS
+Imports System.IO
+Imports System.Security.Permissions
+Imports System.Collections.Concurrent
+Imports System.Runtime.InteropServices
+Imports Microsoft.Win32
+
+''' <summary>
+''' Splitter that paints a grip of three dots and two-tone lines over the bar, centred again on
+''' every resize.
+''' </summary>
+Public Class SplitContainerEx : Inherits SplitContainer
+
+    Public Sub New()
+
+        ' Force move on splitter resize
+        Me.ResizeRedraw = True
+
+        ' Force double buffering
+        Me.DoubleBuffered = True
+
+    End Sub
+
+    ''' <summary>
+    ''' The attribute only tells the designer which value to leave out of generated code. It does
+    ''' not set the width.
+    ''' </summary>
+    <DefaultValue(GetType(Integer), "5")>
+    <Description("Determines the thickness of the splitter.")>
+    Public Overridable Shadows Property SplitterWidth As Integer
+        Get
+            Return MyBase.SplitterWidth
+        End Get
+        Set(ByVal value As Integer)
+            ' Widths below 5 are raised to 5, so a request for 2 gives a 5-pixel bar.
+            If value < 5 Then
+                value = 5
+            End If
+
+            MyBase.SplitterWidth = value
+        End Set
+    End Property
+
+    Protected Overrides Sub OnPaint(e As PaintEventArgs)
+
+        ' Base painting runs first so the grip is drawn on top of it. The halves below are Doubles
+        ' rounded half-to-even into the Point: Left 100 and Width 5 give 101.5, which becomes 102.
+        MyBase.OnPaint(e)
+        ' Local variables
+        Dim ptCenter As New Point(SplitterRectangle.Left - 1 + (SplitterRectangle.Width / 2), SplitterRectangle.Top - 2 + (SplitterRectangle.Height / 2))
+
+        ' Draw main central ellipsis
+        e.Graphics.FillEllipse(SystemBrushes.ControlLightLight, ptCenter.X + 1, ptCenter.Y + 1, 3, 3)
+        ' The light dot sits one pixel right and below, and the dark dot drawn over it leaves a
+        ' highlight edge.
+        e.Graphics.FillEllipse(SystemBrushes.ControlDark, ptCenter.X, ptCenter.Y, 3, 3)
+
+        ' A horizontal bar stacks the panels, so the dots spread along X and the lines run to the
+        ' left and right edges.
+        If Me.Orientation = Orientation.Horizontal Then
+            ' Draw additional ellipses
+            e.Graphics.FillEllipse(SystemBrushes.ControlLightLight, ptCenter.X - 9, ptCenter.Y + 1, 3, 3)
+            e.Graphics.FillEllipse(SystemBrushes.ControlLightLight, ptCenter.X + 11, ptCenter.Y + 1, 3, 3)
+            e.Graphics.FillEllipse(SystemBrushes.ControlDark, ptCenter.X - 10, ptCenter.Y, 3, 3)
+            e.Graphics.FillEllipse(SystemBrushes.ControlDark, ptCenter.X + 10, ptCenter.Y, 3, 3)
+
+            ' Draw the separator lines
+            e.Graphics.DrawLine(SystemPens.ControlLight, ptCenter.X - 20, ptCenter.Y + 1, 0, ptCenter.Y + 1)
+            ' Lines stop 20 pixels short of the centre on each side, clearing the outer dots at
+            ' plus or minus 10.
+            e.Graphics.DrawLine(SystemPens.ControlDark, ptCenter.X - 20, ptCenter.Y + 2, 0, ptCenter.Y + 2)
+            e.Graphics.DrawLine(SystemPens.ControlLight, ptCenter.X + 20, ptCenter.Y + 1, Me.Width, ptCenter.Y + 1)
+            e.Graphics.DrawLine(SystemPens.ControlDark, ptCenter.X + 20, ptCenter.Y + 2, Me.Width, ptCenter.Y + 2)
+        Else
+            ' Draw additional ellipses
+            e.Graphics.FillEllipse(SystemBrushes.ControlLightLight, ptCenter.X + 1, ptCenter.Y - 9, 3, 3)
+            e.Graphics.FillEllipse(SystemBrushes.ControlLightLight, ptCenter.X + 1, ptCenter.Y + 11, 3, 3)
+            e.Graphics.FillEllipse(SystemBrushes.ControlDark, ptCenter.X, ptCenter.Y - 10, 3, 3)
+            e.Graphics.FillEllipse(SystemBrushes.ControlDark, ptCenter.X, ptCenter.Y + 10, 3, 3)
+
+            ' Draw the separator lines
+            e.Graphics.DrawLine(SystemPens.ControlLight, ptCenter.X + 1, ptCenter.Y - 20, ptCenter.X + 1, 0)
+            e.Graphics.DrawLine(SystemPens.ControlDark, ptCenter.X + 2, ptCenter.Y - 20, ptCenter.X + 2, 0)
+            e.Graphics.DrawLine(SystemPens.ControlLight, ptCenter.X + 1, ptCenter.Y + 20, ptCenter.X + 1, Me.Height)
+            e.Graphics.DrawLine(SystemPens.ControlDark, ptCenter.X + 2, ptCenter.Y + 20, ptCenter.X + 2, Me.Height)
+        End If
+
+    End Sub
+
+End Class
+''' <summary>
+''' Holds both folder roots, the file lists read from them and the jobs built between them.
+''' </summary>
+Public Class Sync
+
+    Public files1 As New List(Of SyncFileInfo)
+    Public files2 As New List(Of SyncFileInfo)
+    Public strFolderPath1 As String
+    Public strFolderPath2 As String
+    ''' <summary>
+    ''' ConcurrentBag accepts adds from several threads but keeps no order and no uniqueness.
+    ''' </summary>
+    Public lstSyncJob As New ConcurrentBag(Of SyncJob)
+    Private filCount As Integer = 0
+    Public Property Folder1() As String
+        Get
+            Return strFolderPath1
+        End Get
+        Set(value As String)
+            ' If ProperPath throws, the field keeps its old value and the log line still runs. It
+            ' logs the raw value, not the stored one.
+            On Error Resume Next
+            strFolderPath1 = ProperPath(value)
+            LogText("Folder 1 Set As " & value)
+        End Set
+    End Property
+
+    Public Property Folder2() As String
+        Get
+            Return strFolderPath2
+        End Get
+        Set(value As String)
+            On Error Resume Next
+            strFolderPath2 = ProperPath(value)
+            LogText("Folder 2 Set As " & value)
+        End Set
+    End Property
+
+    Public Enum FolderType
+        folder1
+        folder2
+    End Enum
+
+    Public Enum SyncOperation
+        syncNew
+        syncUpdated
+        syncDeleted
+        syncUnknown
+    End Enum
+
+    Public Class SyncJob
+        Public Source As String
+        Public Destination As String
+        Public Path As String
+        Public FolderFrom As Integer
+        Public FolderTo As Integer
+        Public FileOperation As SyncOperation
+        Public FileModDate As Date
+        Public FileCreateDate As Date
+        Public FileSize As Long
+        Public Skipped As Boolean = False
+        Public Excluded As Boolean = False
+        Public Deleted As Boolean = False
+        Public PathFolder As String
+        Public FileOrigModDate As Date
+        Public FileOrigSize As Long
+        Public Extension As String
+
+        ''' <summary>
+        ''' Equality rests on Path alone, compared ignoring case. The other object is late-bound and
+        ''' must expose Path.
+        ''' </summary>
+        Public Overrides Function Equals(other As Object) As Boolean
+            Return [String].Equals(Me.Path, other.Path, StringComparison.CurrentCultureIgnoreCase)
+        End Function
+
+        Public Overrides Function GetHashCode() As Integer
+            Dim hash1 = Me.Source.ToLower.GetHashCode()
+            Dim hash3 = Me.Destination.ToLower.GetHashCode()
+            Return hash1 Xor hash3
+        End Function
+    End Class
+
+    ''' <summary>
+    ''' Removes the root by length only, without checking that the path starts with it: root C:\Data
+    ''' and C:\Data\a.txt give \a.txt. A path shorter than the root throws.
+    ''' </summary>
+    Public Function StripFolderPath(FolderNo As FolderType, strFullPath As String) As String
+
+        StripFolderPath = strFullPath
+
+        Select Case FolderNo
+            Case FolderType.folder1
+                StripFolderPath = strFullPath.Substring(strFolderPath1.Length)
+            Case FolderType.folder2
+                StripFolderPath = strFullPath.Substring(strFolderPath2.Length)
+        End Select
+
+    End Function
+
+
+    Public Class SyncFileInfo
+        Public FilePath As String
+        Public FileModDate As Date
+        Public FileCreateDate As Date
+        Public FileSize As Long
+
+        <StructLayout(LayoutKind.Explicit)> 'allow our fields to overlap
+        Private Structure HashCodeNoOverflow
+            ''' <summary>
+            ''' Both fields start at byte 0, so on little-endian Windows Int32 reads the low 32 bits
+            ''' of Int64. Storing a Long and reading Int32 truncates without the overflow check CInt
+            ''' would do.
+            ''' </summary>
+            <FieldOffset(0)> Public Int64 As Long
+            <FieldOffset(0)> Public Int32 As Integer
+        End Structure
+
+        'tolerance for file compare (2 seconds)
+        Private Const twoSeconds As Long = 20000000
+
+        'Fixes the issue with SMB (Windows Server) and Mac hard drives by rounding up dates
+        Private Function roundUpDate(theDateTime As Date) As Date
+            ' Always moves up to the next multiple of two seconds, even from an exact one: 3 s
+            ' becomes 4 s, and 4 s becomes 6 s. Times match only inside the same slot, so 1.9 s
+            ' and 2.1 s differ.
+            Dim theTicks As Long = theDateTime.Ticks
+            Dim remainder As Long = theTicks Mod twoSeconds ' Use modulo
+            Return New DateTime(theTicks + (twoSeconds - remainder))
+        End Function
+
+        ''' <summary>
+        ''' Size takes part only when IgnoreFileSize is off. GetHashCode reads the same setting, so
+        ''' changing it while items sit in a hashed set breaks lookups.
+        ''' </summary>
+        Public Overrides Function Equals(other As Object) As Boolean
+            If My.Settings.IgnoreFileSize Then
+                Return (FilePath.ToLower = other.FilePath.ToLower AndAlso roundUpDate(FileModDate) = roundUpDate(other.FileModDate))
+            Else
+                Return (FilePath.ToLower = other.FilePath.ToLower AndAlso roundUpDate(FileModDate) = roundUpDate(other.FileModDate) AndAlso FileSize = other.FileSize)
+            End If
+        End Function
+
+        ' Algorithm based on reference type hash code recommendations
+        Public Overrides Function GetHashCode() As Integer
+            If My.Settings.IgnoreFileSize Then
+                Dim hash As New HashCodeNoOverflow
+                hash.Int64 = 17
+                ' Integer times 23L is computed as Long and cannot overflow, and only the low 32
+                ' bits carry on. First step: 17 * 23 = 391, plus the path hash.
+                hash.Int64 = hash.Int32 * 23L + FilePath.ToLower.GetHashCode
+                ' Hashes the rounded date, matching what Equals compares, so dates in one slot
+                ' hash alike.
+                hash.Int64 = hash.Int32 * 23L + roundUpDate(FileModDate).GetHashCode
+                Return hash.Int32
+            Else
+                Dim hash As New HashCodeNoOverflow
+                hash.Int64 = 17
+                hash.Int64 = hash.Int32 * 23L + FilePath.ToLower.GetHashCode
+                hash.Int64 = hash.Int32 * 23L + roundUpDate(FileModDate).GetHashCode
+                hash.Int64 = hash.Int32 * 23L + FileSize.GetHashCode
+                Return hash.Int32
+            End If
+        End Function
+    End Class
+
+End Class
