@@ -210,7 +210,9 @@ Public Class Common
     ''' <remarks></remarks>
     Public Shared Function getFolderFromFullFilePath(ByVal strFullFilePath As String, Optional ByVal noTrailingSLash As Boolean = True) As String
         Try
-            Dim strPath As String = Mid(strFullFilePath, 1, InStrRev(strFullFilePath, "\"))
+            ' Mono gives the part of a path below a folder root with "/" separators, so the last
+            ' of either separator ends the folder.
+            Dim strPath As String = Mid(strFullFilePath, 1, Math.Max(InStrRev(strFullFilePath, "\"), InStrRev(strFullFilePath, "/")))
             If noTrailingSLash Then
                 If strPath.EndsWith("\") Then
                     Return strPath.Substring(0, strPath.Length - 1)

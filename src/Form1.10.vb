@@ -398,7 +398,7 @@ Partial Public Class Form1
             Me.Hide()
         End If
 
-        SaveSettings(True)
+        FormWindowSettings.SaveSettings(True)
         LogText("Program closed.")
         Call ShadowCopyDispose(False)
 

@@ -18,6 +18,15 @@ Partial Public Class Form1
         resultErrors
     End Enum
 
+    ''' <summary>
+    ''' The values are the SyncType option stored in each profile and the cboSyncType index.
+    ''' </summary>
+    Public Enum SyncType
+        syncTwoWay
+        syncOneWay
+        syncOneWayReversed
+    End Enum
+
     Private Enum lstProfilesColumns As Integer
         lstName = 0
         lstLastRun = 1

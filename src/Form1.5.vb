@@ -24,7 +24,7 @@ Partial Public Class Form1
 
         ' Our file wasn't present in folder1, so at the very lease we need to copy the file to folder1.
         ' Figure out if the file exists in folder1? Presumably, it'd been renamed.
-        Dim currFirstCopy = (From f1 In firstNotSecond Where f1.FileName = currFile.FileName AndAlso f1.FileSize = currFile.FileSize AndAlso f1.FileModDate = currFile.FileModDate Select f1)
+        Dim currFirstCopy = (From f1 In firstNotSecond Where f1.FilePath.ToLower = currFile.FilePath.ToLower Select f1)
         Select Case currFirstCopy.Count
             Case 0
                 ' A match for our file wasn't found in folder1, so we need to copy the file from folder2 to folder1. 
@@ -138,7 +138,7 @@ Partial Public Class Form1
 
         ' Our file wasn't present in folder2, so at the very lease we need to copy the file to folder2.
         ' Figure out if the file exists in folder2? Presumably, it'd been renamed.
-        Dim currSecondCopy = (From f2 In secondNotFirst Where f2.FileName = currFile.FileName AndAlso f2.FileSize = currFile.FileSize AndAlso f2.FileModDate = currFile.FileModDate Select f2)
+        Dim currSecondCopy = (From f2 In secondNotFirst Where f2.FilePath.ToLower = currFile.FilePath.ToLower Select f2)
         Select Case currSecondCopy.Count
             Case 0
                 ' A match for our file wasn't found in folder2, so we need to copy the file from folder1 to folder2. 

@@ -61,6 +61,7 @@ Partial Public Class Form1
                 'Changes Delete behaviour to true and store
                 LogText("Command-line: Delete files not existing in source")
                 chkDelete.Checked = True
+                bolDeleteFiles = True
                 Config.SetOption("SyncDelete", True)
                 Config.Store()
             ElseIf strStartupArguments(intCounter) = "-nosubfolders" Then

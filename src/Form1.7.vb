@@ -89,7 +89,9 @@ Partial Public Class Form1
     Public Function ResizeImageWithAlpha(ByVal originalImage As Image, ByVal newWidth As Integer, ByVal newHeight As Integer) As Bitmap
         ' Create a new bitmap with the desired size and the same resolution as the original
         Dim resizedImage As New Bitmap(newWidth, newHeight)
-        resizedImage.SetResolution(originalImage.HorizontalResolution, originalImage.VerticalResolution)
+        ' Mono's libgdiplus gives a new bitmap (as each image of an ImageList is) a resolution of 0,
+        ' which SetResolution refuses; such an original leaves the new bitmap at its default.
+        If originalImage.HorizontalResolution > 0 Then resizedImage.SetResolution(originalImage.HorizontalResolution, originalImage.VerticalResolution)
 
         Using g As Graphics = Graphics.FromImage(resizedImage)
             ' SourceCopy writes the source pixels, alpha included, straight onto the blank bitmap

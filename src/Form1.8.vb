@@ -96,7 +96,7 @@ Partial Public Class Form1
 
             If bolRowAdd Then
 
-                If objSyncJob.FolderFrom = Sync.FileFolder.folder1 Then
+                If objSyncJob.FolderFrom = Sync.FolderType.folder1 Then
                     fileitem1(lngItemCount1) = New ListViewItem()
 
                     With fileitem1(lngItemCount1)
@@ -134,13 +134,13 @@ Partial Public Class Form1
                         Else
 
                             Select Case objSyncJob.FolderFrom
-                                Case Sync.FileFolder.folder1
+                                Case Sync.FolderType.folder1
                                     .ForeColor = gblColourGreen
                                     .SubItems(0).ForeColor = gblColourGreen
                                     .SubItems(1).ForeColor = gblColourGreen
                                     .SubItems(2).ForeColor = gblColourGreen
                                     .SubItems(3).ForeColor = gblColourGreen
-                                Case Sync.FileFolder.folder2
+                                Case Sync.FolderType.folder2
                                     .ForeColor = gblColourBlue
                                     .SubItems(0).ForeColor = gblColourBlue
                                     .SubItems(1).ForeColor = gblColourBlue
@@ -221,13 +221,13 @@ Partial Public Class Form1
                         Else
 
                             Select Case objSyncJob.FolderFrom
-                                Case Sync.FileFolder.folder1
+                                Case Sync.FolderType.folder1
                                     .ForeColor = gblColourGreen
                                     .SubItems(0).ForeColor = gblColourGreen
                                     .SubItems(1).ForeColor = gblColourGreen
                                     .SubItems(2).ForeColor = gblColourGreen
                                     .SubItems(3).ForeColor = gblColourGreen
-                                Case Sync.FileFolder.folder2
+                                Case Sync.FolderType.folder2
                                     .ForeColor = gblColourBlue
                                     .SubItems(0).ForeColor = gblColourBlue
                                     .SubItems(1).ForeColor = gblColourBlue
@@ -291,13 +291,13 @@ Partial Public Class Form1
                         End Select
 
                         Select Case objSyncJob.FolderFrom
-                            Case Sync.FileFolder.folder1
+                            Case Sync.FolderType.folder1
                                 .ForeColor = gblColourGreen
                                 .SubItems(0).ForeColor = gblColourGreen
                                 .SubItems(1).ForeColor = gblColourGreen
                                 .SubItems(2).ForeColor = gblColourGreen
                                 .SubItems(3).ForeColor = gblColourGreen
-                            Case Sync.FileFolder.folder2
+                            Case Sync.FolderType.folder2
                                 .ForeColor = gblColourBlue
                                 .SubItems(0).ForeColor = gblColourBlue
                                 .SubItems(1).ForeColor = gblColourBlue
@@ -363,13 +363,13 @@ Partial Public Class Form1
                         End Select
 
                         Select Case objSyncJob.FolderFrom
-                            Case Sync.FileFolder.folder1
+                            Case Sync.FolderType.folder1
                                 .ForeColor = gblColourGreen
                                 .SubItems(0).ForeColor = gblColourGreen
                                 .SubItems(1).ForeColor = gblColourGreen
                                 .SubItems(2).ForeColor = gblColourGreen
                                 .SubItems(3).ForeColor = gblColourGreen
-                            Case Sync.FileFolder.folder2
+                            Case Sync.FolderType.folder2
                                 .ForeColor = gblColourBlue
                                 .SubItems(0).ForeColor = gblColourBlue
                                 .SubItems(1).ForeColor = gblColourBlue

@@ -200,7 +200,7 @@ Partial Public Class Form1
                             'any other sync direction, so ovewrite or just skip all files
 
                             'check if it's due to be deleted based on SyncGetAction value		
-                            If SyncJob.FileOperation = Sync.SyncOperation.syncDelete Then
+                            If SyncJob.Deleted Then
                                 'delete
 
                                 If CBool(CustomConfig.Config.GetOption("SyncDelete", "")) Then

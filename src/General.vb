@@ -156,8 +156,9 @@ Module General
         Dim path As String
         If bolReturnWithoutVersion = True Then
             path = config.FilePath
-            Dim index As Integer = InStrRev(path, "\")
-            path = path.Substring(0, InStrRev(path, "\", index - 1))
+            ' The folder above the version folder; Mono's paths are separated by "/".
+            Dim index As Integer = InStrRev(path, System.IO.Path.DirectorySeparatorChar)
+            path = path.Substring(0, InStrRev(path, System.IO.Path.DirectorySeparatorChar, index - 1))
         Else
             path = ProperPath(System.IO.Path.GetDirectoryName(config.FilePath))
         End If

@@ -57,6 +57,9 @@ Public Class Logger
             ' Runs before the StreamWriter opens, so an oversized log is deleted and a fresh one
             ' is started.
             CheckLogSizeAndClear()
+            ' On Windows the settings save has made this folder already; under Mono the settings
+            ' are kept elsewhere, so it may not exist yet.
+            Directory.CreateDirectory(LogFilePath)
             'Use "true" parameter to append, not overwrite, existing file.
             _Writer = New StreamWriter(LogFilePath & LogFile, True)
         Catch ex As IOException
