@@ -14,8 +14,8 @@ Public Class CommandLineTests
         Using proc As Process = run.Start()
             Try
                 Dim strExpected As String = "SwiftSync v" & Version & " - Default Profile"
-                Assert.True(ProgramRun.WaitFor(Function() WindowTitles().Contains(strExpected)), String.Join(", ", WindowTitles()))
-                Assert.NotNull(run.Found("Default Profile.cfg"))
+                Assert.True(ProgramRun.WaitFor(Function() WindowTitles(proc.Id).Contains(strExpected)), String.Join(", ", WindowTitles(proc.Id)))
+                Assert.True(run.Found("Default Profile.cfg") IsNot Nothing, String.Join(", ", Directory.GetFileSystemEntries(run.Home, "*", SearchOption.AllDirectories)))
                 Assert.Contains("Program started. v" & Version, run.Log)
             Finally
                 proc.Kill()
@@ -24,10 +24,10 @@ Public Class CommandLineTests
     End Sub
 
     ''' <summary>
-    ''' The titles of the windows on the display whose title starts with "SwiftSync v".
+    ''' The titles of the process's windows on the display.
     ''' </summary>
-    Private Shared Function WindowTitles() As String()
-        Using xdotool As Process = Process.Start(New ProcessStartInfo("xdotool", "search --name ""^SwiftSync v"" getwindowname %@") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+    Private Shared Function WindowTitles(intProcess As Integer) As String()
+        Using xdotool As Process = Process.Start(New ProcessStartInfo("xdotool", "search --pid " & intProcess & " --name ""."" getwindowname %@") With {.UseShellExecute = False, .RedirectStandardOutput = True})
             Dim strTitles As String = xdotool.StandardOutput.ReadToEnd()
             xdotool.WaitForExit()
             Return strTitles.Split({vbLf}, StringSplitOptions.RemoveEmptyEntries)
@@ -167,7 +167,7 @@ Public Class CommandLineTests
     Public Sub AProfilesFolderBesideTheProgramIsUsedAsTheProfileFolder()
         Dim run As New ProgramRun
         Dim strProgramFolder As String = Directory.CreateDirectory(Path.Combine(run.Home, "Portable")).FullName
-        For Each strFile As String In Directory.GetFiles(AppDomain.CurrentDomain.BaseDirectory)
+        For Each strFile As String In Directory.GetFiles(Path.GetDirectoryName(GetType(SwiftSync.Form1).Assembly.Location))
             File.Copy(strFile, Path.Combine(strProgramFolder, Path.GetFileName(strFile)))
         Next
         Dim strFolder1 As String = run.Folder("F1", "a.txt", "portable")

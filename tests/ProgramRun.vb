@@ -13,7 +13,7 @@ Friend Class ProgramRun
     ''' profile folder.
     ''' </summary>
     Public ReadOnly Property ProfileFolder As String = Path.Combine(Home, "Profiles")
-    Public Property Program As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "SwiftSync.exe")
+    Public Property Program As String = GetType(SwiftSync.Form1).Assembly.Location
 
     ''' <summary>
     ''' Starts the program; it runs until it closes itself or the test stops it.

@@ -67,7 +67,8 @@ Friend Module Ui
     End Sub
 
     ''' <summary>
-    ''' Waits for an open dialog with a button of that text and clicks it; returns the dialog's text.
+    ''' Waits for an open dialog with a button of that text, types into its text box if asked, and
+    ''' clicks the button; returns the dialog's message (or title).
     ''' </summary>
     Public Function Answer(strButton As String, Optional strTyped As String = Nothing) As String
         Dim strDialogText As String = Nothing
@@ -75,8 +76,10 @@ Friend Module Ui
                                                           For Each frmDialog As Form In Application.OpenForms.Cast(Of Form)().ToArray()
                                                               Dim butAnswer As Button = AllControls(frmDialog).OfType(Of Button)().FirstOrDefault(Function(b) b.Text.Replace("&", "") = strButton)
                                                               If frmDialog.Visible AndAlso frmDialog.Modal AndAlso butAnswer IsNot Nothing Then
-                                                                  strDialogText = String.Join(" | ", AllControls(frmDialog).Select(Function(c) c.Text).Where(Function(t) t <> ""))
-                                                                  If strTyped IsNot Nothing Then AllControls(frmDialog).First(Function(c) TypeOf c Is TextBox OrElse TypeOf c Is ComboBox).Text = strTyped
+                                                                  ' Mono's message box draws its text; it is kept in a field.
+                                                                  Dim fldMessage = frmDialog.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                                                                  strDialogText = If(fldMessage Is Nothing, frmDialog.Text, CStr(fldMessage.GetValue(frmDialog)))
+                                                                  If strTyped IsNot Nothing Then AllControls(frmDialog).First(Function(c) TypeOf c Is TextBox OrElse (TypeOf c Is ComboBox AndAlso CType(c, ComboBox).DropDownStyle = ComboBoxStyle.DropDown)).Text = strTyped
                                                                   butAnswer.PerformClick()
                                                                   Return True
                                                               End If
@@ -98,6 +101,20 @@ Friend Module Ui
         Act(Sub() Application.DoEvents())
     End Sub
 
+    Public Sub Close()
+        If uiControl Is Nothing Then Return
+        Act(Sub()
+                For Each frmOpen As Form In Application.OpenForms.Cast(Of Form)().ToArray()
+                    frmOpen.Dispose()
+                Next
+                uiMain.Dispose()
+                uiControl.Dispose()
+                Application.ExitThread()
+            End Sub)
+        GC.Collect()
+        GC.WaitForPendingFinalizers()
+    End Sub
+
     Public ReadOnly Property Log As String
         Get
             Return Run(Function()
@@ -109,3 +126,17 @@ Friend Module Ui
     End Property
 
 End Module
+
+''' <summary>
+''' The tests that use the main window share it; when they are done its windows are disposed while
+''' the display is still there, so no control is left for finalizers at the runner's exit.
+''' </summary>
+<CollectionDefinition("Main window")>
+Public Class MainWindowCollection
+    Implements ICollectionFixture(Of MainWindowCollection), IDisposable
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Ui.Close()
+    End Sub
+
+End Class
