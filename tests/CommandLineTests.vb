@@ -23,6 +23,22 @@ Public Class CommandLineTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub TheChosenProfileAndSettingsAreKeptForTheNextStart()
+        Dim run As New ProgramRun
+        run.WriteProfile("Kept", "SyncType", "0")
+        run.Run(Path.Combine(run.ProfileFolder, "Kept.cfg"), "-sync", "-monitor")
+
+        Using proc As Process = run.Start()
+            Try
+                Assert.True(ProgramRun.WaitFor(Function() WindowTitles(proc.Id).Contains("SwiftSync v" & Version & " - Kept")), String.Join(", ", WindowTitles(proc.Id)))
+                Assert.True(ProgramRun.WaitFor(Function() run.Log.Contains("Error - Cannot monitor Folder 1")), run.Log)
+            Finally
+                proc.Kill()
+            End Try
+        End Using
+    End Sub
+
     ''' <summary>
     ''' The titles of the process's windows on the display.
     ''' </summary>
