@@ -19,6 +19,11 @@ Public Class UiTests
         Ui.WaitIdle()
     End Sub
 
+    ''' <summary>
+    ''' Raises a list's ColumnClick as a click on a column header does.
+    ''' </summary>
+    Private Shared ReadOnly onColumnClick As Reflection.MethodInfo = GetType(ListView).GetMethod("OnColumnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+
     Private Shared Function Rows(lstFolder As ListView) As String()
         Return Ui.Run(Function() lstFolder.Items.Cast(Of ListViewItem).Select(Function(i) i.Text).ToArray())
     End Function
@@ -144,7 +149,6 @@ Public Class UiTests
                    Main.chkShowSkipped.Checked = True
                End Sub)
 
-        Dim onColumnClick As Reflection.MethodInfo = GetType(ListView).GetMethod("OnColumnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
         Ui.Act(Sub() If Ui.Run(Function() Config.GetOption("SortColumn", "0")) = "2" Then onColumnClick.Invoke(Main.lstFolder1, {New ColumnClickEventArgs(0)}))
         Ui.Act(Sub() onColumnClick.Invoke(Main.lstFolder1, {New ColumnClickEventArgs(2)}))
         Assert.Equal({"small.txt", "", "big.txt"}, Rows(Main.lstFolder1))
@@ -215,7 +219,6 @@ Public Class UiTests
         Ui.Act(Sub() Main.ToolStripMenuItem4.PerformClick())
         Assert.True(ProgramRun.WaitFor(Function() File.Exists(StubRecord("explorer.log")) AndAlso File.ReadAllText(StubRecord("explorer.log")).Contains(strFolder1)))
 
-        Dim onColumnClick As Reflection.MethodInfo = GetType(ListView).GetMethod("OnColumnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
         Ui.Act(Sub() onColumnClick.Invoke(Main.lstProfiles, {New ColumnClickEventArgs(5)}))
         Assert.Equal(5, Ui.Run(Function() SwiftSync.My.Settings.SortProfileColumn))
         Ui.Act(Sub() onColumnClick.Invoke(Main.lstProfiles, {New ColumnClickEventArgs(0)}))
