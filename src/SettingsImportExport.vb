@@ -19,6 +19,7 @@ Module SettingsImportExport
                 Dim strProfilePath As String = ProgPath & "Profiles"
                 If Directory.GetFiles(strProfilePath, "*.cfg").Count >= 1 Then
                     My.Settings.ProfilesPath = strProfilePath
+                    Form1.strProfileFolder = strProfilePath
                     My.Settings.Save()
                 End If
             End If

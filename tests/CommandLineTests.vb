@@ -196,6 +196,7 @@ Public Class CommandLineTests
         run.Run("-syncall")
 
         Assert.Contains("Profile loaded: '" & strProgramFolder & "\Profiles\Travel.cfg'", run.Log)
+        Assert.Contains("Profile loaded: '" & strProgramFolder & "\Profiles\Default Profile.cfg'", run.Log)
         Assert.Equal("portable", File.ReadAllText(Path.Combine(strFolder2, "a.txt")))
     End Sub
 
