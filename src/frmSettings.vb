@@ -255,7 +255,7 @@ Public Class frmSettings
         ' bgwTaskQuery_RunWorkerCompleted exactly; "Working..." matches neither, so no task action
         ' is taken.
         If butTaskCreate.Text = "Create Task" Then
-            TaskSchedCreateRepeatedTask(numTaskFrequency.Value, cboTaskFrequency.SelectedIndex, txtTaskCommandLine.Text)
+            TaskSchedCreateRepeatedTask(numTaskFrequency.Value, cboTaskFrequency.SelectedIndex, " " & txtTaskCommandLine.Text)
         ElseIf butTaskCreate.Text = "Remove Existing Task" Then
             TaskSchedDeleteTask(strTaskSchedRepeatedName)
         End If
@@ -269,7 +269,7 @@ Public Class frmSettings
     Private Sub butTaskCreateDaily_Click(sender As Object, e As EventArgs) Handles butTaskCreateDaily.Click
 
         If butTaskCreateDaily.Text = "Create Task" Then
-            TaskSchedCreateDailyTask(dteTime.Value.Hour, dteTime.Value.Minute, txtTaskCommandLine.Text)
+            TaskSchedCreateDailyTask(dteTime.Value.Hour, dteTime.Value.Minute, " " & txtTaskCommandLine.Text)
         ElseIf butTaskCreateDaily.Text = "Remove Existing Task" Then
             TaskSchedDeleteTask(strTaskSchedDailyName)
         End If

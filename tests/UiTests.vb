@@ -278,14 +278,17 @@ Public Class UiTests
     Public Sub ScheduledTasksAreCreatedAndRemovedThroughSchtasks()
         Dim frmOptions As SwiftSync.frmSettings = OpenSettingsDialog()
         Dim strTasks As String = StubRecord("schtasks")
+        Dim strCommand As String = "'" & Application.ExecutablePath & "' -min -syncall"
         Assert.Equal({"Create Task", "Create Task"}, Ui.Run(Function() {frmOptions.butTaskCreate.Text, frmOptions.butTaskCreateDaily.Text}))
         Ui.Act(Sub() frmOptions.tabPage.SelectedTab = frmOptions.TabPage3)
 
         Ui.Act(Sub() frmOptions.butTaskCreate.PerformClick())
         Assert.True(ProgramRun.WaitFor(Function() Ui.Run(Function() frmOptions.butTaskCreate.Text = "Remove Existing Task")))
         Assert.Contains("/sc HOURLY /mo 1 ", File.ReadAllText(Path.Combine(strTasks, "SwiftSync - Repeated task")))
+        Assert.Contains(strCommand, File.ReadAllText(Path.Combine(strTasks, "SwiftSync - Repeated task")))
         Ui.Act(Sub() frmOptions.butTaskCreateDaily.PerformClick())
         Assert.True(ProgramRun.WaitFor(Function() Ui.Run(Function() frmOptions.butTaskCreateDaily.Text = "Remove Existing Task")))
+        Assert.Contains(strCommand, File.ReadAllText(Path.Combine(strTasks, "SwiftSync - Daily")))
         Ui.Act(Sub() frmOptions.chkRunAtStart.Checked = True)
         Assert.True(ProgramRun.WaitFor(Function() File.Exists(Path.Combine(strTasks, "SwiftSync - Run at startup"))))
         Assert.Contains("-min", File.ReadAllText(Path.Combine(strTasks, "SwiftSync - Run at startup")))
