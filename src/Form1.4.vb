@@ -418,7 +418,9 @@ Partial Public Class Form1
             mnuTraySyncAll.Text = "Cancelling..."
             bgwSyncAll.CancelAsync()
 
-            ' Stop any background search/file copy
+            ' Stop any background search/file copy. A running compare's completion reads the
+            ' "Cancelling..." caption as cancelled, so no sync of this profile follows.
+            If bgwFileSearch.IsBusy Then mnuSyncCompare.Text = "Cancelling..."
             bgwFileSearch.CancelAsync()
             bgwFileCopy.CancelAsync()
 

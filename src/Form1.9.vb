@@ -543,6 +543,7 @@ Partial Public Class Form1
             mnuSyncCompare.Text = "Compare"
             ' After a cancelled compare the job list is incomplete, so sync stays disabled.
             EnableControls(buttonDisableType.disableSync)
+            bolSyncAll = False
         End If
     End Sub
 
