@@ -26,8 +26,9 @@ Module General
         Try
             Dim Url As String = "https://downloads.example/files/swiftsync.txt"
             Dim httpClient As New WebClient()
-            Dim htmlReader As StreamReader = New StreamReader(httpClient.OpenRead(Url))
-            versionString = Trim(htmlReader.ReadLine)
+            Using htmlReader As StreamReader = New StreamReader(httpClient.OpenRead(Url))
+                versionString = Trim(htmlReader.ReadLine)
+            End Using
         Catch ex As Exception
             versionString = "Error: " & ex.Message
         End Try
