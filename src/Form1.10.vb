@@ -396,6 +396,9 @@ Partial Public Class Form1
             'if close to tray has been selected then
             e.Cancel = True
             Me.Hide()
+        Else
+            ' The program really closes: its tray icon goes now, not in a finalizer at exit.
+            NotifyIcon1.Dispose()
         End If
 
         FormWindowSettings.SaveSettings(True)
