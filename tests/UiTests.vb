@@ -313,7 +313,7 @@ Public Class UiTests
                    SwiftSync.LogText("Sync complete. 1 synced, 0 skipped, 0 deleted, 0 errors.")
                    SwiftSync.LogText("Error - second problem")
                End Sub)
-        Assert.Contains("second problem", Ui.Log)
+        Assert.True(ProgramRun.WaitFor(Function() Ui.Log.Contains("second problem")), Ui.Log)
         Ui.Act(Sub()
                    SwiftSync.My.Settings.LogViewInternalViewer = True
                    Main.mnuSyncViewLog.PerformClick()
