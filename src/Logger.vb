@@ -50,7 +50,7 @@ Public Class Logger
     End Sub
 
     Public Sub CloseLogFile()
-        _Writer.Close()
+        _Writer?.Close()
     End Sub
     Public Sub OpenForWriting()
         Try
@@ -104,26 +104,40 @@ Public Class Logger
     Public Sub Log(ByVal Message As String)
         Try
             Messages.Enqueue(Message)
-            ' Only one worker runs at a time. It drains the queue and flushes, then the completion
-            ' event clears _WorkerTask so the next Log call starts another.
-            If _WorkerTask Is Nothing Then
-                _WorkerTask = New Task(
-                    Sub()
-                        Dim writeMe As String
-                        While Messages.Any
-                            writeMe = ""
-                            If Messages.TryDequeue(writeMe) Then
-                                _Writer.WriteLine(writeMe)
-                            Else
-                                Stop
-                            End If
-                        End While
-                        _Writer.Flush()
-                        RaiseEvent WorkerTaskCompleted()
-                    End Sub
-                )
-                _WorkerTask.Start()
-            End If
+            ' Only one worker runs at a time. It drains the queue and flushes, then, under the same
+            ' lock as this check, it drains again if a message came meanwhile, or raises the
+            ' completion event, which clears _WorkerTask so the next Log call starts another. A
+            ' failed write ends the worker the same way.
+            SyncLock Messages
+                If _WorkerTask Is Nothing Then
+                    _WorkerTask = New Task(
+                        Sub()
+                            Dim writeMe As String
+                            Dim bolDone As Boolean
+                            Do
+                                Try
+                                    While Messages.Any
+                                        writeMe = ""
+                                        If Messages.TryDequeue(writeMe) Then
+                                            _Writer.WriteLine(writeMe)
+                                        Else
+                                            Exit While
+                                        End If
+                                    End While
+                                    _Writer.Flush()
+                                Catch ex As Exception
+                                    bolDone = True
+                                End Try
+                                SyncLock Messages
+                                    bolDone = bolDone OrElse Messages.IsEmpty
+                                    If bolDone Then RaiseEvent WorkerTaskCompleted()
+                                End SyncLock
+                            Loop Until bolDone
+                        End Sub
+                    )
+                    _WorkerTask.Start()
+                End If
+            End SyncLock
         Catch ex As Exception
             ' The error text is only queued, so it appears in the log only when a later worker
             ' drains the queue.

@@ -307,8 +307,15 @@ Public Class UiTests
 
     <Fact>
     Public Sub TheLogViewerColoursAndFindsItsWay()
+        ' A line logged while the log file is closed stops no later line.
         Ui.Act(Sub()
                    SwiftSync.theLog.ClearLogFile()
+                   SwiftSync.theLog.CloseLogFile()
+                   SwiftSync.LogText("Logged while closed")
+               End Sub)
+        Threading.Thread.Sleep(1000)
+        Ui.Act(Sub()
+                   SwiftSync.theLog.OpenForWriting()
                    SwiftSync.LogText("Error - first problem")
                    SwiftSync.LogText("Sync complete. 1 synced, 0 skipped, 0 deleted, 0 errors.")
                    SwiftSync.LogText("Error - second problem")
