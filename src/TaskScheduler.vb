@@ -44,7 +44,7 @@ Module TaskScheduler
 
             ' Not awaited, and the exit code is never read. Only a failure to launch reaches the
             ' message box.
-            Process.Start(p)
+            Process.Start(p).Dispose()
 
         Catch ex As Exception
             MsgBox("Error adding task: " & ex.Message, MsgBoxStyle.Exclamation)
@@ -76,7 +76,7 @@ Module TaskScheduler
          .Arguments = strArguments
          }
 
-            Process.Start(p)
+            Process.Start(p).Dispose()
 
         Catch ex As Exception
             MsgBox("Error adding task: " & ex.Message, MsgBoxStyle.Exclamation)
@@ -105,7 +105,7 @@ Module TaskScheduler
          .Arguments = strArguments
          }
 
-            Process.Start(p)
+            Process.Start(p).Dispose()
 
         Catch ex As Exception
             MsgBox("Error adding task: " & ex.Message, MsgBoxStyle.Exclamation)
@@ -115,7 +115,7 @@ Module TaskScheduler
     Public Sub TaskSchedDeleteTask(strName As String)
         Try
             ' /f skips the confirmation prompt. A missing task makes schtasks fail quietly, with
-            ' no message box.
+            ' no message box. The delete is awaited, so a create that follows it cannot race it.
             Dim strArguments As String = "/delete /tn """ & strName & """ /f"
 
             Dim p As New ProcessStartInfo With {
@@ -125,7 +125,9 @@ Module TaskScheduler
          .Arguments = strArguments
          }
 
-            Process.Start(p)
+            Using proc As Process = Process.Start(p)
+                proc.WaitForExit()
+            End Using
 
         Catch ex As Exception
             MsgBox("Error removing task: " & ex.Message, MsgBoxStyle.Exclamation)
@@ -143,21 +145,22 @@ Module TaskScheduler
             .Arguments = strArguments
             }
 
-            Dim proc As Process = Process.Start(p)
+            Using proc As Process = Process.Start(p)
 
-            ' Blocks the caller until schtasks exits. The first check comes after 500 ms.
-            Do
-                proc.Refresh()
-                Thread.Sleep(500)
-            Loop Until proc.WaitForExit(2000)
+                ' Blocks the caller until schtasks exits. The first check comes after 500 ms.
+                Do
+                    proc.Refresh()
+                    Thread.Sleep(500)
+                Loop Until proc.WaitForExit(2000)
 
-            ' Exit code 0 means the query found the task. Any failure, including a failure to
-            ' launch, returns False.
-            If proc.ExitCode = 0 Then
-                Return True
-            Else
-                Return False
-            End If
+                ' Exit code 0 means the query found the task. Any failure, including a failure to
+                ' launch, returns False.
+                If proc.ExitCode = 0 Then
+                    Return True
+                Else
+                    Return False
+                End If
+            End Using
         Catch ex As Exception
         End Try
 

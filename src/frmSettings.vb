@@ -260,8 +260,11 @@ Public Class frmSettings
             TaskSchedDeleteTask(strTaskSchedRepeatedName)
         End If
 
-        ' The query re-runs to show whether the create or delete took effect.
+        ' The query re-runs to show whether the create or delete took effect. Both task buttons
+        ' wait for it; its completion enables them again.
         butTaskCreate.Text = "Working..."
+        butTaskCreate.Enabled = False
+        butTaskCreateDaily.Enabled = False
         bgwTaskQuery.RunWorkerAsync()
 
     End Sub
@@ -275,6 +278,8 @@ Public Class frmSettings
         End If
 
         butTaskCreateDaily.Text = "Working..."
+        butTaskCreate.Enabled = False
+        butTaskCreateDaily.Enabled = False
         bgwTaskQuery.RunWorkerAsync()
 
     End Sub

@@ -282,7 +282,11 @@ Public Class UiTests
         Assert.Equal({"Create Task", "Create Task"}, Ui.Run(Function() {frmOptions.butTaskCreate.Text, frmOptions.butTaskCreateDaily.Text}))
         Ui.Act(Sub() frmOptions.tabPage.SelectedTab = frmOptions.TabPage3)
 
-        Ui.Act(Sub() frmOptions.butTaskCreate.PerformClick())
+        Ui.Act(Sub()
+                   frmOptions.butTaskCreate.PerformClick()
+                   ' The other button waits for the query that this click started.
+                   frmOptions.butTaskCreateDaily.PerformClick()
+               End Sub)
         Assert.True(ProgramRun.WaitFor(Function() Ui.Run(Function() frmOptions.butTaskCreate.Text = "Remove Existing Task")))
         Assert.Contains("/sc HOURLY /mo 1 ", File.ReadAllText(Path.Combine(strTasks, "SwiftSync - Repeated task")))
         Assert.Contains(strCommand, File.ReadAllText(Path.Combine(strTasks, "SwiftSync - Repeated task")))
