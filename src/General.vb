@@ -43,9 +43,7 @@ Module General
         Dim updateAvailable As Boolean
 
         Try
-            ' A string shorter than six characters makes Substring throw, which lands in the Catch
-            ' and also reports no update.
-            If versionToCompareTo.Substring(0, 6) = "Error:" Then
+            If versionToCompareTo.StartsWith("Error:") Then
                 Return False
             End If
             ' Version compares each component as a number, so "1.10" counts as newer than "1.9".
@@ -72,7 +70,7 @@ Module General
         Dim infoText As String
 
         Try
-            If versionToCompareTo.Substring(0, 6) = "Error:" Then
+            If versionToCompareTo.StartsWith("Error:") Then
                 Return "Unable to check for updates."
             End If
             Dim progVersion As New Version(Common.ProgVersion)

@@ -54,7 +54,7 @@ Public Class frmHelp
         lblUpdate01.Text = GetVersionInfoText(WebsiteVersion)
         ' A version text starting with "Error:" means the check failed, so the download link stays
         ' hidden.
-        If WebsiteVersion.Substring(0, 6) = "Error:" Then
+        If WebsiteVersion.StartsWith("Error:") Then
             lblUpdate02.Visible = False
         Else
             If WebsiteUpgradeAvailable = True Then

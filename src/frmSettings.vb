@@ -334,7 +334,7 @@ Public Class frmSettings
 
         ' A version string starting with "Error:" marks a failed lookup, so the download link
         ' stays hidden.
-        If WebsiteVersion.Substring(0, 6) = "Error:" Then
+        If WebsiteVersion.StartsWith("Error:") Then
             lblUpdate02.Visible = False
 
         ElseIf WebsiteUpgradeAvailable Then

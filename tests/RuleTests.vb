@@ -39,6 +39,8 @@ Public Class RuleTests
         Assert.Equal("A program update is available (999.0.0).", GetVersionInfoText("999.0.0"))
         Assert.Equal("You are running the latest version.", GetVersionInfoText(Common.ProgVersion))
         Assert.Equal("You are running a newer version than is currently available (0.1.0.0).", GetVersionInfoText("0.1.0.0"))
+        Assert.True(IsUpdateAvailable("9.1.0"))
+        Assert.Equal("A program update is available (9.1.0).", GetVersionInfoText("9.1.0"))
         Assert.StartsWith("Error: ", GetWebsiteVersion())
     End Sub
 
