@@ -252,6 +252,7 @@ Public Class Common
             ' background the text sits on a transparent bitmap.
             TextGraphics.DrawImage(BackgroundIcon.ToBitmap, 0, 0, IconWidth, IconHeight)
         Else
+            TextGraphics.Dispose()
             TextGraphics = Graphics.FromImage(TextBitmap)
         End If
         TextGraphics.DrawString(Text, Font, TextBrush, -0, -0)
@@ -260,8 +261,12 @@ Public Class Common
         ' Whoever keeps the icon owns that handle.
         Dim TextIcon As Icon = Icon.FromHandle(TextBitmap.GetHicon)
 
+        TextGraphics.Dispose()
+        TextBitmap.Dispose()
+        TextBrush.Dispose()
         TextBitmap = Nothing
         TextBrush = Nothing
+        Return TextIcon
 
         Return TextIcon
     End Function
@@ -348,9 +353,10 @@ Public Class Common
     ''' <remarks></remarks>
     Public Shared Function nZ(ByVal valueToCheck As Object, Optional ByVal valueToReturnIfNull As Object = 0) As Object
         On Error Resume Next
-        ' Or evaluates all three tests. The late-bound comparison with Nothing also treats 0,
-        ' False and "" as empty, so these return the default too.
-        If IsDBNull(valueToCheck) Or valueToCheck = Nothing Or valueToCheck = "" Then
+        ' OrElse stops at the first test that holds, and the text test reads the value as text, so
+        ' a number or a date is compared without an error. The late-bound comparison with Nothing
+        ' also treats 0, False and "" as empty, so these return the default too.
+        If IsDBNull(valueToCheck) OrElse valueToCheck = Nothing OrElse valueToCheck.ToString() = "" Then
             Return valueToReturnIfNull
         Else
             Return valueToCheck
@@ -385,7 +391,7 @@ Public Class Common
                 If Mid(thePath, Len(thePath)) = "\" Then
                     Return thePath.Substring(0, Len(thePath) - 1)
                 Else
-                    Return thePath & "\"
+                    Return thePath
                 End If
             Else
                 Return thePath

@@ -11,6 +11,7 @@ Public Class RuleTests
     Public Sub PathHelpersSplitWindowsAndMonoPaths()
         Assert.Equal("C:\a\", Common.ProperPath("C:\a"))
         Assert.Equal("C:\a\", Common.ProperPath("C:\a\"))
+        Assert.Equal({"C:\a", "C:\a", "C:\"}, {Common.ProperPath2("C:\a\", True), Common.ProperPath2("C:\a", True), Common.ProperPath2("C:\", True)})
         Assert.Equal("txt", Common.getExtension("C:\a\b.txt"))
         Assert.Equal("", Common.getExtension("C:\a\b"))
         Assert.Equal("C:\a", Common.getFolderFromFullFilePath("C:\a\b.txt"))
@@ -28,6 +29,7 @@ Public Class RuleTests
         Assert.Equal("abc", Common.ConvertBytes("abc"))
         Assert.Equal("Synch...", Common.trimCharacters("Synchronise", 5))
         Assert.Equal("Sync", Common.trimCharacters("Sync", 5))
+        Assert.Equal({5, #1/1/2026#, "none", "none"}, {Common.nZ(5), Common.nZ(#1/1/2026#), Common.nZ("", "none"), Common.nZ(DBNull.Value, "none")})
         Assert.Equal({"1 hr, 2 mins", "1 day, 1 hr, 1 min", "850ms", "2 secs"}, Ui.Run(Function() {Main.secondsToWhatever(3725), Main.secondsToWhatever(90061), Main.ConvertMiliSeconds(850), Main.ConvertMiliSeconds(2500)}))
     End Sub
 
