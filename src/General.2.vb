@@ -167,9 +167,8 @@ Public Class Sync
         End Function
 
         Public Overrides Function GetHashCode() As Integer
-            Dim hash1 = Me.Source.ToLower.GetHashCode()
-            Dim hash3 = Me.Destination.ToLower.GetHashCode()
-            Return hash1 Xor hash3
+            ' Hashed on Path alone, as Equals compares, so equal jobs hash alike.
+            Return Me.Path.ToLower.GetHashCode()
         End Function
     End Class
 

@@ -66,6 +66,13 @@ Public Class RuleTests
     End Sub
 
     <Fact>
+    Public Sub JobsForOnePathAreOneRow()
+        Dim job1to2 As New Sync.SyncJob With {.Path = "Sub\A.txt", .Source = "/one/Sub\A.txt", .Destination = "/two/Sub\A.txt"}
+        Dim job2to1 As New Sync.SyncJob With {.Path = "sub\a.txt", .Source = "/two/sub\a.txt", .Destination = "/one/sub\a.txt"}
+        Assert.Single({job1to2, job2to1, New Sync.SyncJob With {.Path = "Sub\A.txt"}}.Distinct())
+    End Sub
+
+    <Fact>
     Public Sub RowsSortAsNumbersDatesOrTextInEitherDirection()
         Dim rows() As ListViewItem = {New ListViewItem({"x", "10"}), New ListViewItem({"y", "9"}), New ListViewItem({"z", "1/2/2026"}), New ListViewItem({"w"})}
         Assert.True(New ListViewItemComparer(1, SortOrder.Ascending).Compare(rows(1), rows(0)) < 0)
