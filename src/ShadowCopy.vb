@@ -55,7 +55,7 @@ Private Function CopyFileEx(<MarshalAsAttribute(UnmanagedType.VBByRefStr)> _
         If iRes = 0 Then
             ' The error is read right after the call, before another API call can change it.
             Dim oEx As New Win32Exception(Runtime.InteropServices.Marshal.GetLastWin32Error())
-            Dim iErr As Integer = oEx.ErrorCode
+            Dim iErr As Integer = oEx.NativeErrorCode
             Dim sErr As String = oEx.Message
             LogText("Error - " & iErr & " - " & sErr)
             LogText("Information: It is possible this file was not synced because it is excluded from VSS " & _
@@ -81,9 +81,11 @@ Private Function CopyFileEx(<MarshalAsAttribute(UnmanagedType.VBByRefStr)> _
 
         bolShadowCopyReady = False
 
-        oVSS.DoSnapshotSet()
-
-        oVSS.BackupComplete()
+        ' The snapshot set is not made again here; the backup's completion is awaited before the
+        ' set is deleted.
+        Using oAsync As IVssAsync = oVSS.BackupComplete()
+            oAsync.Wait()
+        End Using
 
         ' The second argument forces deletion of the snapshot set.
         oVSS.DeleteSnapshotSet(gSnapshotSet, True)
@@ -145,7 +147,7 @@ Private Function CopyFileEx(<MarshalAsAttribute(UnmanagedType.VBByRefStr)> _
 
             If strDestinationFolder <> "" Then
 
-                sVolume2 = FiSrc.Directory.Root.Name
+                sVolume2 = FiDes.Directory.Root.Name
 
                 If sVolume <> sVolume2 Then
 
@@ -153,7 +155,7 @@ Private Function CopyFileEx(<MarshalAsAttribute(UnmanagedType.VBByRefStr)> _
                         gSnapshot2 = oVSS.AddToSnapshotSet(sVolume2, Guid.Empty)
                         bolTraceTwo = True
                     Catch ex As Exception
-                        LogText("Error - ShadowCopy could not snapshot " & sVolume)
+                        LogText("Error - ShadowCopy could not snapshot " & sVolume2)
                     End Try
 
                 End If

@@ -26,7 +26,7 @@ Namespace Global.Alphaleonis.Win32.Vss
         Function AddToSnapshotSet(strVolumeName As String, gProvider As Guid) As Guid
         Function PrepareForBackup() As IVssAsync
         Function DoSnapshotSet() As IVssAsync
-        Sub BackupComplete()
+        Function BackupComplete() As IVssAsync
         Sub DeleteSnapshotSet(gSnapshotSet As Guid, bolForceDelete As Boolean)
         Function GetSnapshotProperties(gSnapshot As Guid) As VssSnapshotProperties
     End Interface
@@ -82,8 +82,9 @@ Namespace Global.Alphaleonis.Win32.Vss
         Public Sub SetBackupState(bolSelectComponents As Boolean, bolBackupBootableSystemState As Boolean, backupType As VssBackupType, bolPartialFileSupport As Boolean) Implements IVssBackupComponents.SetBackupState
         End Sub
 
-        Public Sub BackupComplete() Implements IVssBackupComponents.BackupComplete
-        End Sub
+        Public Function BackupComplete() As IVssAsync Implements IVssBackupComponents.BackupComplete
+            Return Me
+        End Function
 
         Public Sub DeleteSnapshotSet(gSnapshotSet As Guid, bolForceDelete As Boolean) Implements IVssBackupComponents.DeleteSnapshotSet
         End Sub
