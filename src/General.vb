@@ -25,9 +25,10 @@ Module General
         Dim versionString As String
         Try
             Dim Url As String = "https://downloads.example/files/swiftsync.txt"
-            Dim httpClient As New WebClient()
-            Using htmlReader As StreamReader = New StreamReader(httpClient.OpenRead(Url))
-                versionString = Trim(htmlReader.ReadLine)
+            Using httpClient As New WebClient()
+                Using htmlReader As StreamReader = New StreamReader(httpClient.OpenRead(Url))
+                    versionString = Trim(htmlReader.ReadLine)
+                End Using
             End Using
         Catch ex As Exception
             versionString = "Error: " & ex.Message
@@ -121,12 +122,13 @@ Module General
     End Function
 
     ''' <summary>
-    ''' Returns True when the subkey is absent, so a missing theme key reads as light mode.
+    ''' Returns True when the subkey or the value is absent, so a missing theme key or value reads as
+    ''' light mode.
     ''' </summary>
     Public Function RegistryValueGet(ByVal baseKey As RegistryKey, ByVal subKeyPath As String, ByVal valueName As String) As Boolean
         Using key As RegistryKey = baseKey.OpenSubKey(subKeyPath)
             If key IsNot Nothing Then
-                Return CBool(key.GetValue(valueName))
+                Return CBool(key.GetValue(valueName, True))
             End If
             Return True
         End Using

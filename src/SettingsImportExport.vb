@@ -91,24 +91,25 @@ Module SettingsImportExport
 
             If strFileName = vbNullString Then
 
-                Dim theFile As New SaveFileDialog
+                Using theFile As New SaveFileDialog
 
-                theFile.DefaultExt = ".cfg"
-                theFile.Filter = "Application Settings (*.cfg)|*.cfg"
-                theFile.Title = "Select where to export to"
+                    theFile.DefaultExt = ".cfg"
+                    theFile.Filter = "Application Settings (*.cfg)|*.cfg"
+                    theFile.Title = "Select where to export to"
 
-                If theFile.ShowDialog = DialogResult.OK Then
+                    If theFile.ShowDialog = DialogResult.OK Then
 
-                    If IO.File.Exists(theFile.FileName) Then Kill(theFile.FileName)
-                    CustomConfig.Config.Initialize(theFile.FileName)
+                        If IO.File.Exists(theFile.FileName) Then Kill(theFile.FileName)
+                        CustomConfig.Config.Initialize(theFile.FileName)
 
-                    For Each itemSetting As SettingsPropertyValue In My.Settings.PropertyValues
-                        CustomConfig.Config.SetOption(itemSetting.Name, itemSetting.PropertyValue.ToString)
-                    Next
+                        For Each itemSetting As SettingsPropertyValue In My.Settings.PropertyValues
+                            CustomConfig.Config.SetOption(itemSetting.Name, itemSetting.PropertyValue.ToString)
+                        Next
 
-                    CustomConfig.Config.Store()
+                        CustomConfig.Config.Store()
 
-                End If
+                    End If
+                End Using
 
             Else
 
@@ -138,7 +139,7 @@ Module SettingsImportExport
 
         Dim objFile As New OpenFileDialog
 
-        objFile.Filter = "Application Settings (*.cfg)|*cfg"
+        objFile.Filter = "Application Settings (*.cfg)|*.cfg"
 
         If objFile.ShowDialog = DialogResult.OK Then
 
@@ -146,7 +147,7 @@ Module SettingsImportExport
             Dim objResult As MsgBoxResult = MsgBox("Are you sure you want to import this settings file. It will overwrite all current settings and is not reversible!", MsgBoxStyle.DefaultButton2 + _
                                                    MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Are you sure?")
 
-            If objResult = MsgBoxResult.No Then Exit Sub
+            If objResult = MsgBoxResult.No Then GoTo ExitSub
 
             CustomConfig.Config.Initialize(objFile.FileName)
 
@@ -171,11 +172,12 @@ Module SettingsImportExport
         End If
 
 ExitSub:
+        objFile?.Dispose()
         Exit Sub
 
 ErrorHandler:
 
-        MsgBox("Error importing settings: " & vbCrLf & Err.ToString, MsgBoxStyle.Exclamation)
+        MsgBox("Error importing settings: " & vbCrLf & Err.Description, MsgBoxStyle.Exclamation)
         GoTo ExitSub
 
     End Sub

@@ -242,8 +242,8 @@ Public Class frmLogView
         e.ChangedRange.SetStyle(blueStyle, "([ \t]Profile loaded:.+|[ \t]Program started.+|[ \t]Program closed.+|[ \t]Command-line:.+)")
         '
         e.ChangedRange.ClearStyle(redStyle)
-        ' The error count must be made only of the digits 1-9, so "0 errors" is not shown in red.
-        e.ChangedRange.SetStyle(redStyle, "([ \t]Error.+|[ \t]Compare cancelled.+|[ \t]Sync all manually cancelled.+|[ \t]Sync manually cancelled.+|[ \t]Sync cancelled.+|[ \t]Warning.+| ([1-9]+)\serrors.+)")
+        ' The error count must start with a digit 1-9, so "0 errors" is not shown in red.
+        e.ChangedRange.SetStyle(redStyle, "([ \t]Error.+|[ \t]Compare cancelled.+|[ \t]Sync all manually cancelled.+|[ \t]Sync manually cancelled.+|[ \t]Sync cancelled.+|[ \t]Warning.+| ([1-9][0-9]*)\serrors.+)")
         '
         e.ChangedRange.ClearStyle(greenStyle)
         e.ChangedRange.SetStyle(greenStyle, "(\s([0-9]+)\sfiles require syncing.+|[ \t]Sync starting.+|[ \t]Sync complete.+|[ \t]Sync all completed.+|[ \t]Sync all commencing.+)")
