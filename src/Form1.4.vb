@@ -138,7 +138,7 @@ Partial Public Class Form1
         ' Function for Log Off
         Try
             General.LogText("Logging off...")
-            Process.Start("shutdown", "-l -t 00")
+            Process.Start("shutdown", "-l")
             bolForceClose = True
             Close()
         Catch ex As Exception

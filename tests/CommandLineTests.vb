@@ -177,6 +177,11 @@ Public Class CommandLineTests
 
         Assert.Contains("Shutting down computer...", run.Log)
         Assert.Equal("-s -t 00", File.ReadAllText(Path.Combine(run.Home, ".swiftsync-stubs", "shutdown.log")).Trim())
+
+        ' Windows' shutdown refuses a time-out with log off.
+        Dim logOff As New ProgramRun
+        logOff.Run(logOff.Folder("F1", "a.txt", "a"), logOff.Folder("F2"), "-sync", "-logoff")
+        Assert.Equal("-l", File.ReadAllText(Path.Combine(logOff.Home, ".swiftsync-stubs", "shutdown.log")).Trim())
     End Sub
 
     <Fact>
