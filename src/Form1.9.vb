@@ -78,6 +78,7 @@ Partial Public Class Form1
 
             'catch any error while processing job item
             Try
+                bolAttributesSet = False
 
                 'check if folder has changed
                 If getFolderFromFullFilePath(SyncJob.Source, True) <> lastDirectory And bolDirDeletePending = True Then
@@ -244,6 +245,8 @@ Partial Public Class Form1
             Catch ex As Exception
                 'catch and log problem with single item, and move on
                 bolDirDeletePending = False
+                'give the source back its read-only attribute
+                If bolAttributesSet = True Then File.SetAttributes(SyncJob.Source, (File.GetAttributes(SyncJob.Source) Or FileAttributes.ReadOnly))
                 lstErrors += 1
                 LogText("Error syncing " & SyncJob.Path & " - " & ex.Message)
             End Try

@@ -94,9 +94,10 @@ Public Class CommandLineTests
     <Fact>
     Public Sub SyncOneWayReversedWithoutDeleteKeepsTheTargetsOwnFiles()
         Dim run As New ProgramRun
-        Dim strFolder1 As String = run.Folder("F1", "mine.txt", "only in 1", "edit.txt", "newer in 1")
-        Dim strFolder2 As String = run.Folder("F2", "theirs.txt", "only in 2", "edit.txt", "older in 2")
+        Dim strFolder1 As String = run.Folder("F1", "mine.txt", "only in 1", "edit.txt", "newer in 1", "ro.txt/in a folder.txt", "where F2 has a file")
+        Dim strFolder2 As String = run.Folder("F2", "theirs.txt", "only in 2", "edit.txt", "older in 2", "ro.txt", "read-only")
         File.SetLastWriteTime(Path.Combine(strFolder2, "edit.txt"), #1/1/2026 10:00:00 AM#)
+        File.SetAttributes(Path.Combine(strFolder2, "ro.txt"), FileAttributes.ReadOnly)
 
         run.Run(strFolder1, strFolder2, "-type2", "-sync")
 
@@ -105,6 +106,9 @@ Public Class CommandLineTests
         Assert.False(File.Exists(Path.Combine(strFolder2, "mine.txt")))
         Assert.Equal("older in 2", File.ReadAllText(Path.Combine(strFolder2, "edit.txt")))
         Assert.Equal("newer in 1", File.ReadAllText(Path.Combine(strFolder1, "edit.txt")))
+        ' The copy onto a folder of the same name fails; the source stays read-only.
+        Assert.Contains("Error syncing ro.txt", run.Log)
+        Assert.True(File.GetAttributes(Path.Combine(strFolder2, "ro.txt")).HasFlag(FileAttributes.ReadOnly))
     End Sub
 
     <Fact>
