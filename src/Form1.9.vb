@@ -73,6 +73,7 @@ Partial Public Class Form1
             'check cancellation before each run
             If bgwFileCopy.CancellationPending Then
                 LogText("Sync manually cancelled.")
+                e.Cancel = True
                 Exit Sub
             End If
 
@@ -340,8 +341,8 @@ Partial Public Class Form1
         UpdateProgress(0, False)
 
         'add results (also delayed to prevent early update to status bar as a result of log function)
-        If lstErrors > 0 Then
-            'there were errors
+        If lstErrors > 0 Or e.Cancelled Then
+            'there were errors, or the sync was cancelled
             SetSyncResult(SyncResult.resultErrors, False)
             ' Elapsed time sums the file build, compare and copy stopwatches, so it includes the
             ' build and compare times recorded by the last compare.
