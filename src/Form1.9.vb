@@ -88,9 +88,15 @@ Partial Public Class Form1
                     If Directory.GetFiles(lastDirectory).Count = 0 AndAlso Directory.GetDirectories(lastDirectory).Count = 0 Then
                         ' The delete is not recursive and runs only when both the file and
                         ' subfolder counts are zero, so a folder that still holds anything is
-                        ' never removed.
-                        Call Directory.Delete(lastDirectory, False)
-                        LogText("Empty folder deleted: " & lastDirectory)
+                        ' never removed. A folder that cannot be deleted is logged as an error, and
+                        ' this job still runs.
+                        Try
+                            Call Directory.Delete(lastDirectory, False)
+                            LogText("Empty folder deleted: " & lastDirectory)
+                        Catch ex As Exception
+                            lstErrors += 1
+                            LogText("Error deleting folder " & lastDirectory & " - " & ex.Message)
+                        End Try
                     End If
                 End If
 
@@ -267,8 +273,13 @@ Partial Public Class Form1
 
         'check to see if last folder change requires deleting previous folder
         If bolDirDeletePending = True AndAlso Directory.GetFiles(lastDirectory).Count = 0 AndAlso Directory.GetDirectories(lastDirectory).Count = 0 Then
-            Call Directory.Delete(lastDirectory, False)
-            LogText("Empty folder deleted: " & lastDirectory)
+            Try
+                Call Directory.Delete(lastDirectory, False)
+                LogText("Empty folder deleted: " & lastDirectory)
+            Catch ex As Exception
+                lstErrors += 1
+                LogText("Error deleting folder " & lastDirectory & " - " & ex.Message)
+            End Try
         End If
 
     End Sub
