@@ -544,6 +544,10 @@ Partial Public Class Form1
                 SetStatus("Error loading file lists - " & ex.Message, True, False, False)
                 SetProfileInfo("Last compare failed to load file lists.")
                 SetSyncResult(SyncResult.resultErrors, False)
+                mnuSyncCompare.Text = "Compare"
+                If bolCommandLineRunAndExit = True Then CloseProgram()
+                EnableControls(buttonDisableType.disableSync)
+                bolSyncAll = False
             End Try
         Else
             'scan was cancelled
