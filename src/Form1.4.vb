@@ -509,8 +509,13 @@ Partial Public Class Form1
         ' Add the icons and items in the list
         For intFile = 0 To Files.Length - 1
 
-            ' Load XML properties
-            xmlDoc = XDocument.Load(Files(intFile))
+            ' Load XML properties; a profile that cannot be read is left out of the list
+            Try
+                xmlDoc = XDocument.Load(Files(intFile))
+            Catch ex As Exception
+                General.LogText("Error - Profile could not be read: " & Files(intFile) & " - " & ex.Message)
+                Continue For
+            End Try
 
             ' Find the details in the XML
             strLastRun = FindProfileValue(xmlDoc, "LastRun")
@@ -620,7 +625,7 @@ Partial Public Class Form1
 
         Next
 
-        lstProfiles.Items.AddRange(items)
+        lstProfiles.Items.AddRange(items.Where(Function(i) i IsNot Nothing).ToArray())
 
         ' Restore profile selected
         If lstProfiles.Items.Count > 0 And intSelectedProfile < lstProfiles.Items.Count Then
