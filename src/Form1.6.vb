@@ -222,6 +222,7 @@ Partial Public Class Form1
                     LogText("Error - Folder 1 (" & syncer.strFolderPath1 & ") not found")
                     If Not bgwSyncAll.IsBusy And Not bolCommandLineRunAndExit And Not bolCommandLineSyncAllAndExit Then MsgBox("Folder 1 (" & syncer.strFolderPath1 & ") could not be found.", vbExclamation)
                     bolSyncAll = False
+                    SetSyncResult(SyncResult.resultErrors, False)
                     SetProfileInfo("Last compare cancelled due folder 1 not being found.")
                     If bolCommandLineRunAndExit Then CloseProgram()
                 ElseIf Not Directory.Exists(syncer.strFolderPath2) Then
