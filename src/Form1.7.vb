@@ -16,9 +16,8 @@ Partial Public Class Form1
 
             Dim foundLVI As ListViewItem = New ListViewItem()
             With lstProfiles
-                ' With a prefix search, the first row at or after intColIndex that starts with the
-                ' name matches, so "Backup" can select "Backup2" if it comes first.
-                foundLVI = .FindItemWithText(theProfileName, True, intColIndex, True)
+                ' A whole-name search, so "Backup" never selects "Backup2" when that row comes first.
+                foundLVI = .FindItemWithText(theProfileName, True, intColIndex, False)
                 If Not foundLVI Is Nothing Then
                     .Items(foundLVI.Index).Selected = True
                     intColIndex = foundLVI.Index + 1

@@ -191,6 +191,16 @@ Public Class UiTests
         Assert.False(File.Exists(Path.Combine(strProfileFolder, "Second.cfg")))
         Assert.EndsWith(" - Renamed", Ui.Run(Function() Main.Text))
         Assert.Equal({"Enabled", "Included"}, Ui.Run(Function() Main.lstProfiles.Items.Cast(Of ListViewItem).Where(Function(i) i.Text = "Renamed").Select(Function(i) i.SubItems(4).Text & "," & i.SubItems(2).Text).Single().Split(","c)))
+        ' Sorted down by name, a name that begins the first profile's comes after it and keeps its own row.
+        Dim strShort As String = Path.GetFileNameWithoutExtension(strFirst).Remove(3)
+        Ui.Act(Sub() onColumnClick.Invoke(Main.lstProfiles, {New ColumnClickEventArgs(0)}))
+        Ui.ActThenAnswer(Sub() Main.mnuMainProfileRename.PerformClick())
+        Ui.Answer("OK", strShort)
+        Assert.True(ProgramRun.WaitFor(Function() Ui.Run(Function() Main.lstProfiles.SelectedItems.Count = 1 AndAlso Main.lstProfiles.SelectedItems(0).Text = strShort)))
+        Ui.ActThenAnswer(Sub() Main.mnuMainProfileRename.PerformClick())
+        Ui.Answer("OK", "Renamed")
+        Assert.True(ProgramRun.WaitFor(Function() File.Exists(Path.Combine(strProfileFolder, "Renamed.cfg"))))
+        Ui.Act(Sub() onColumnClick.Invoke(Main.lstProfiles, {New ColumnClickEventArgs(0)}))
 
         Ui.Act(Sub() Main.lstProfiles.Items.Cast(Of ListViewItem).First(Function(i) SwiftSync.My.Settings.Profile <> strFirst AndAlso i.Text = Path.GetFileNameWithoutExtension(strFirst)).Selected = True)
         Assert.Equal(strFolderA, Ui.Run(Function() Main.txtFolder1.Text))
