@@ -541,10 +541,10 @@ Partial Public Class Form1
         intSelectedFilesNotGood = 0
         strSelectedClipboard.Clear()
 
-        If bgwCopySelectedFiles.CancellationPending = True Then Exit Sub
+        If bgwCopyFileList.CancellationPending = True Then Exit Sub
 
         For i = 0 To UBound(tmpSelectedFileIDs)
-            If bgwCopySelectedFiles.CancellationPending = True Then Exit Sub
+            If bgwCopyFileList.CancellationPending = True Then Exit Sub
             If tmpSelectedFileIDs(i).Text <> "" Then
                 lngSelectedFileCount += 1
                 ' Plain concatenation: either the working folder must end with a separator or the

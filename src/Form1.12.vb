@@ -72,11 +72,11 @@ Partial Public Class Form1
         ' strSelectedClipboard must already exist, or Clear throws before any file is processed.
         strSelectedClipboard.Clear()
 
-        If bgwExcludeFiles.CancellationPending Then Exit Sub
+        If bgwExcludeFilesTemp.CancellationPending Then Exit Sub
         ' tmpSelectedFileIDs must be set before the worker starts, because UBound throws on an
         ' unset array.
         For i8 As Integer = 0 To UBound(tmpSelectedFileIDs)
-            If bgwExcludeFiles.CancellationPending Then Exit For
+            If bgwExcludeFilesTemp.CancellationPending Then Exit For
             ' Items with empty text are skipped and are not counted.
             If tmpSelectedFileIDs(i8).Text <> "" Then
                 lngSelectedFileCount += 1
