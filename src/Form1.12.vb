@@ -82,13 +82,14 @@ Partial Public Class Form1
                 lngSelectedFileCount += 1
                 strSelectedFilePath = tmpSelectedFileIDs(i8).Text
 
-                ' A failing file is only counted. The loop continues with the next item, so one
-                ' bad file does not stop the batch.
+                ' A failing file is counted and its path noted. The loop continues with the next
+                ' item, so one bad file does not stop the batch.
                 Try
                     ExcludeFileTemporarily(strSelectedFilePath)
                     intSelectedFilesGood += 1
                 Catch ex As Exception
                     If strSelectedErrors <> "" Then strSelectedErrors &= vbNewLine
+                    strSelectedErrors &= strSelectedFilePath
                     intSelectedFilesNotGood += 1
                 End Try
             End If
