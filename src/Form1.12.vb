@@ -279,17 +279,26 @@ Partial Public Class Form1
     Private Sub CreateListViewBGImage()
 
         Dim bmpProfileBG As New Bitmap(lstProfiles.ClientSize.Width, lstProfiles.ClientSize.Height)
-        Graphics.FromImage(bmpProfileBG).Clear(lstProfiles.BackColor)
+        Using g As Graphics = Graphics.FromImage(bmpProfileBG)
+            g.Clear(lstProfiles.BackColor)
+        End Using
+        If lstProfiles.BackgroundImage IsNot Nothing Then lstProfiles.BackgroundImage.Dispose()
         lstProfiles.BackgroundImage = bmpProfileBG
         lstProfiles.BackgroundImageTiled = True
 
         Dim bmpFolder1BG As New Bitmap(lstFolder1.ClientSize.Width, lstFolder1.ClientSize.Height)
-        Graphics.FromImage(bmpFolder1BG).Clear(lstFolder1.BackColor)
+        Using g As Graphics = Graphics.FromImage(bmpFolder1BG)
+            g.Clear(lstFolder1.BackColor)
+        End Using
+        If lstFolder1.BackgroundImage IsNot Nothing Then lstFolder1.BackgroundImage.Dispose()
         lstFolder1.BackgroundImage = bmpFolder1BG
         lstFolder1.BackgroundImageTiled = True
 
         Dim bmpFolder2BG As New Bitmap(lstFolder2.ClientSize.Width, lstFolder2.ClientSize.Height)
-        Graphics.FromImage(bmpFolder2BG).Clear(lstFolder2.BackColor)
+        Using g As Graphics = Graphics.FromImage(bmpFolder2BG)
+            g.Clear(lstFolder2.BackColor)
+        End Using
+        If lstFolder2.BackgroundImage IsNot Nothing Then lstFolder2.BackgroundImage.Dispose()
         lstFolder2.BackgroundImage = bmpFolder2BG
         lstFolder2.BackgroundImageTiled = True
 
