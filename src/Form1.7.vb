@@ -74,6 +74,7 @@ Partial Public Class Form1
         For Each img2 As Image In tempImageList.Images
             imageList.Images.Add(img2)
         Next
+        tempImageList.Dispose()
     End Sub
     Private Sub exportImagesDebug()
         Dim thePath As String = "D:\VB NET\SwiftSync NET 9 Rebuild\Resources\"
