@@ -2,9 +2,10 @@ Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
     Private Function GetDPI() As Decimal
-        Dim g As Graphics = CreateGraphics()
-        ' 96 DPI is the 100% scale baseline, so 144 DPI returns 1.5.
-        Return g.DpiX / 96
+        Using g As Graphics = CreateGraphics()
+            ' 96 DPI is the 100% scale baseline, so 144 DPI returns 1.5.
+            Return g.DpiX / 96
+        End Using
     End Function
 
     ''' <summary>
@@ -107,7 +108,7 @@ Partial Public Class Form1
 
         ' Seconds are only shown when the span is under an hour, so 3725 gives "1 hr, 2 mins" and
         ' 90061 gives "1 day, 1 hr, 1 min". Zero gives an empty string.
-        If seconds > 0 And hours < 1 Then
+        If seconds > 0 And days = 0 And hours < 1 Then
             If strFinal <> "" Then strFinal &= ", "
             strFinal &= (seconds) & " sec"
             If seconds > 1 Then strFinal &= "s"
