@@ -375,8 +375,8 @@ Partial Public Class Form1
 
         filCount = 0
 
-        filCount1 = 0
-        filCount2 = 0
+        If FolderNo = Sync.FolderType.folder1 Then filCount1 = 0
+        If FolderNo = Sync.FolderType.folder2 Then filCount2 = 0
 
         Try
 
