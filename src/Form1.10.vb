@@ -402,8 +402,8 @@ Partial Public Class Form1
         End If
 
         FormWindowSettings.SaveSettings(True)
-        LogText("Program closed.")
-        Call ShadowCopyDispose(False)
+        If Not e.Cancel Then LogText("Program closed.")
+        If Not e.Cancel Then Call ShadowCopyDispose(False)
 
         Config.Store()
     End Sub
