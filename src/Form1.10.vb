@@ -402,8 +402,10 @@ Partial Public Class Form1
         End If
 
         FormWindowSettings.SaveSettings(True)
-        If Not e.Cancel Then LogText("Program closed.")
-        If Not e.Cancel Then Call ShadowCopyDispose(False)
+        If Not e.Cancel Then
+            LogText("Program closed.")
+            Call ShadowCopyDispose(False)
+        End If
 
         Config.Store()
     End Sub
