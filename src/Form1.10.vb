@@ -1,6 +1,5 @@
 Imports System.Collections.Concurrent
 Imports System.IO
-Imports SwiftSync.CustomConfig
 
 Partial Public Class Form1
     Inherits Form

@@ -1,8 +1,3 @@
-Imports System.IO
-Imports FastColoredTextBoxNS
-Imports Microsoft.WindowsAPICodePack.Dialogs
-Imports Alphaleonis.Win32.Vss
-
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 

@@ -1,11 +1,5 @@
-Imports System.Collections.Concurrent
 Imports System.Collections.Specialized
-Imports System.ComponentModel
 Imports System.IO
-Imports AlphaVSS
-Imports AlphaVSS.Enums
-Imports FastColoredTextBoxNS
-Imports Timer = System.Windows.Forms.Timer
 
 
 Partial Public Class Form1

@@ -1,6 +1,5 @@
 Imports System.IO
 Imports System.Threading
-Imports System.Xml.Linq
 
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form

@@ -1,11 +1,6 @@
 Imports System.Collections.Concurrent
-Imports System.ComponentModel
 Imports System.IO
-Imports System.Runtime.CompilerServices
 Imports System.Threading
-Imports AlphaVSS.Common
-Imports Microsoft.WindowsAPICodePack.Dialogs
-Imports Microsoft.WindowsAPICodePack.Dialogs.Controls
 
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form

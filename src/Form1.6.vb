@@ -1,20 +1,4 @@
 Imports System.IO
-Imports System.Drawing.Drawing2D
-Imports System.Runtime.InteropServices
-Imports System.Threading
-Imports System.Text.RegularExpressions
-Imports System.Windows.Forms.VisualStyles.VisualStyleElement.Window
-Imports SwiftSync.CustomConfig
-Imports SwiftSync.SyncPartial
-Imports FastColoredTextBoxNS
-Imports System.Net.Mail
-Imports System.Security.Cryptography
-Imports System.Threading.Tasks
-Imports CustomColorControl
-Imports SwiftSync.NativeMethods
-Imports System.Drawing
-Imports AlphaVSS
-Imports System.Data.SqlTypes
 
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form

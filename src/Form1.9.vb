@@ -1,8 +1,6 @@
 Imports System.ComponentModel
 Imports System.IO
-Imports FastColoredTextBoxNS
 Imports Microsoft.WindowsAPICodePack.Taskbar
-Imports System.Collections.Concurrent
 
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form

@@ -1,8 +1,3 @@
-Imports System.ComponentModel
-Imports System.Buffers
-Imports System.IO
-Imports System.Runtime.InteropServices
-
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form

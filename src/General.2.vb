@@ -1,11 +1,6 @@
 Imports System.ComponentModel
-Imports System.Windows.Forms
-Imports FastColoredTextBoxNS
-Imports System.IO
-Imports System.Security.Permissions
 Imports System.Collections.Concurrent
 Imports System.Runtime.InteropServices
-Imports Microsoft.Win32
 
 ''' <summary>
 ''' Splitter that paints a grip of three dots and two-tone lines over the bar, centred again on

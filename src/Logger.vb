@@ -1,6 +1,5 @@
 Imports System.Collections.Concurrent
 Imports System.IO
-Imports System.Threading.Tasks
 
 ''' <summary>
 ''' Writes log lines on a background task so callers do not wait for disk writes.

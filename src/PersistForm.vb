@@ -1,5 +1,3 @@
-Imports System.Windows.Forms
-
 ''' <summary>
 ''' Keeps one form's size, position and window state in My.Settings under keys built from the form
 ''' name, such as "Form1_Width". A stored -1 means no value has been saved yet.

@@ -1,6 +1,4 @@
-Imports System.Security.Permissions
 Imports System.Threading
-Imports System.Windows.Forms
 
 ''' <summary>
 ''' Builds schtasks.exe command lines for the tool's three named tasks.

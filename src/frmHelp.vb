@@ -1,5 +1,3 @@
-Imports System.ComponentModel
-
 Public Class frmHelp
     Private WebsiteVersion As String
     Private WebsiteUpgradeAvailable As Boolean
