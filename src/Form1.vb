@@ -1,46 +1,82 @@
-<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Imports System.Collections.Specialized
+Imports System.IO
+
+
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-    'Required by the Windows Form Designer
-    Private components As System.ComponentModel.IContainer
+    Private syncer As New Sync
 
-    Friend WithEvents mnuMainHelp As System.Windows.Forms.ToolStripButton
-    Friend WithEvents mnuSync As System.Windows.Forms.ToolStrip
-    Friend WithEvents mnuSyncCompare As System.Windows.Forms.ToolStripButton
-    Friend WithEvents mnuSyncSync As System.Windows.Forms.ToolStripButton
-    Friend WithEvents ToolStripSeparator7 As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents mnuSyncViewLog As System.Windows.Forms.ToolStripButton
-    Friend WithEvents ToolStripSeparator8 As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents ToolStripLabel1 As System.Windows.Forms.ToolStripLabel
-    Friend WithEvents mnuSyncMonitor As System.Windows.Forms.ToolStripButton
-    Friend WithEvents mnuSyncSyncChanges As System.Windows.Forms.ToolStripButton
-    Friend WithEvents ToolStripSeparator9 As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents tblLayoutFilters As System.Windows.Forms.TableLayoutPanel
-    Friend WithEvents chkShowDeleted As System.Windows.Forms.CheckBox
-    Friend WithEvents chkShowUpdated As System.Windows.Forms.CheckBox
-    Friend WithEvents chkShowNew As System.Windows.Forms.CheckBox
-    Friend WithEvents mnuFolder1CopyPathString As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents mnuFolder2CopyPathString As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents bgwCopyFileList As System.ComponentModel.BackgroundWorker
-    Friend WithEvents ToolStripSeparator11 As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents mnuFolder2Exclude As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ToolStripSeparator10 As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents mnuFolder1Exclude As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents bgwExcludeFiles As System.ComponentModel.BackgroundWorker
-    Friend WithEvents bgwExcludeFilesTemp As System.ComponentModel.BackgroundWorker
-    Friend WithEvents mnuFolder2ExcludeTemp As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents mnuFolder1ExcludeTemp As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents cboExclusions As System.Windows.Forms.ComboBox
-    Friend WithEvents butExcludesAdd As System.Windows.Forms.Button
-    Friend WithEvents butExcludesDelete As System.Windows.Forms.Button
-    Friend WithEvents butExclusionsClear As System.Windows.Forms.Button
-    Friend WithEvents ToolStripSeparator12 As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents ToolStripMenuItem6 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ColumnHeader6 As System.Windows.Forms.ColumnHeader
-    Friend WithEvents ColumnHeader5 As System.Windows.Forms.ColumnHeader
-    Friend WithEvents chkIncludeSubFolders As System.Windows.Forms.CheckBox
-    Friend WithEvents imlSyncType As System.Windows.Forms.ImageList
+    Private stpWatchFileBuild As New Stopwatch
+    Private stpWatchCompare As New Stopwatch
+    Private stpWatchCopy As New Stopwatch
+    Private stpWatchSyncAll As New Stopwatch
+
+    Private bolForceClose As Boolean = False
+    Private bolIncludeSubFolders As Boolean = True
+    Private sortedColumn As Integer = 0 'sort by name
+    Private sortedAsc As Boolean = True 'sort direction
+    Private sortedProfileAsc As Boolean = True
+    Public lstErrors As Integer = 0
+    Public lstSynced As Integer = 0
+    Public lstDeleted As Integer = 0
+    Public lstSkipped As Integer = 0
+    Public cmpErrors As Integer = 0
+    Private intLastSelectedProfileIndex As Integer = 0
+    Public bolUseShadowCopy As Boolean = False
+    Private bolDeleteFiles As Boolean = False
+    Private bolShowSkipped As Boolean = True
+    Private bolShowNew As Boolean = True
+    Private bolShowDeleted As Boolean = True
+    Private bolShowUpdated As Boolean = True
+    Private intProgressProgressUpdate As Integer = 500
+    Public maxParallelThreadsBuild As Integer = 1
+    Public maxParallelThreadsCompare As Integer = 4
+    Public bolFolderSearchAsync As Boolean = False
+    Public bolProfileColourGrade As Boolean = False
+    Dim strExclude As New List(Of String)
+    Private bolSilentProfileLoad As Boolean = False
+    Public strProfileFolder As String = General.GetUserConfigPath(True) & "Profiles"
+    Dim lngFolder1Size As Long = 0
+    Dim lngFolder2Size As Long = 0
+    Dim lngFolderSyncSize As Long = 0
+
+    Dim bolFormIsLoaded As Boolean = False
+    Dim strSelectedFilePath As String = ""
+    Dim strSelectedErrors As String = ""
+    Dim intSelectedFilesGood As Integer = 0
+    Dim intSelectedFilesNotGood As Integer = 0
+    Dim strSelectedClipboard As New StringCollection
+    Dim strCopyWorkingFolder As String = ""
+    Dim strDeleteWorkingFolder As String = ""
+    Private bolCommandLineRunAndExit As Boolean = False
+    Private bolCommandLineSyncAllAndExit As Boolean = False
+    Private bolShutdown As Boolean = False
+    Private bolRestart As Boolean = False
+    Private bolLogOff As Boolean = False
+    ''' <summary>
+    ''' Field initializers run before the constructor body, so this receives the form before
+    ''' InitializeComponent has created any of its controls.
+    ''' </summary>
+    Dim FormWindowSettings As New PersistForm(Me)
+
+    Dim filCount1 As Integer = 0
+    Dim filCount2 As Integer = 0
+    Dim filCount As Integer = 0
+    Dim filCountActual As Integer = 0
+
+    Dim bolSyncAll As Boolean = False
+
+    Public strExclusionsText As String = ""
+
+    Dim bolLstViewSelectionChanging As Boolean = False
+    ''' <summary>
+    ''' Without a SynchronizingObject, FileSystemWatcher raises its events on thread-pool threads,
+    ''' so handlers for these two watchers must marshal any control access back to the UI thread.
+    ''' </summary>
+    WithEvents fsw1 As New FileSystemWatcher
+    WithEvents fsw2 As New FileSystemWatcher
+    Dim bolAutoSyncChanges As Boolean = False
 
     Dim sortedProfileColumn As ColumnHeader 'Stores the currently sorted column
 
@@ -70,5 +106,29 @@ Partial Public Class Form1
     ''' </summary>
     Dim firstNotSecond As List(Of Sync.SyncFileInfo)   'F1 only
     Dim secondNotFirst As List(Of Sync.SyncFileInfo)   'F2 only
+
+    Public Sub New()
+        InitializeComponent()
+    End Sub
+
+    ''' <summary>
+    ''' Clean up any resources being used.
+    ''' </summary>
+    ''' <param name="disposing">true if managed resources should be disposed; otherwise, false.</param>
+    <System.Diagnostics.DebuggerNonUserCode()>
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        ' The Finally makes the base form release its own resources even if disposing the
+        ' components throws.
+        Try
+            ' When disposing is False the call comes from finalization, and other managed objects
+            ' must not be touched. The components container stays Nothing when the designer added
+            ' no components to it.
+            If disposing AndAlso (components IsNot Nothing) Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
 
 End Class
