@@ -255,7 +255,7 @@ Public Class Common
             TextGraphics.Dispose()
             TextGraphics = Graphics.FromImage(TextBitmap)
         End If
-        TextGraphics.DrawString(Text, Font, TextBrush, -0, -0)
+        TextGraphics.DrawString(Text, Font, TextBrush, 0, 0)
 
         ' The Icon returned does not release the handle made by GetHicon when it is disposed.
         ' Whoever keeps the icon owns that handle.
@@ -266,8 +266,6 @@ Public Class Common
         TextBrush.Dispose()
         TextBitmap = Nothing
         TextBrush = Nothing
-        Return TextIcon
-
         Return TextIcon
     End Function
 

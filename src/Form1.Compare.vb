@@ -240,7 +240,6 @@ Partial Public Class Form1
         'Someone please tell me I don't have to do the comparison by brute force – 06/08/2012
 
         Try
-            Dim searchWatch = New Stopwatch()
             ' A ConcurrentBag is used because both Parallel.ForEach passes add jobs from several
             ' threads at once. Jobs come out in no set order.
             syncer.lstSyncJob = New ConcurrentBag(Of Sync.SyncJob)

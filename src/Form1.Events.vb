@@ -19,7 +19,7 @@ Partial Public Class Form1
         If bgwCopySelectedFiles.CancellationPending Then Exit Sub
 
         For n As Integer = 0 To UBound(tmpSelectedFileIDs)
-            If DirectCast(bgwCopySelectedFiles, System.ComponentModel.BackgroundWorker).CancellationPending Then Exit For
+            If bgwCopySelectedFiles.CancellationPending Then Exit For
             If tmpSelectedFileIDs(n).Text <> "" Then
                 lngSelectedFileCount += 1
                 ' Joined without adding a separator, so the list text must already carry whatever

@@ -235,7 +235,7 @@ Partial Public Class Form1
     End Sub
 
     Private Sub cboExclusions_KeyUp(sender As Object, e As KeyEventArgs) Handles cboExclusions.KeyUp
-        If e.KeyCode = Keys.Return Or e.KeyCode = Keys.Return Then
+        If e.KeyCode = Keys.Return Then
             If Not cboExclusions.Items.Contains(cboExclusions.Text) Then
                 If cboExclusions.Text.Contains("|") Then
                     For Each tmpExclude As String In Split(cboExclusions.Text, "|")

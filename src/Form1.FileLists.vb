@@ -168,7 +168,7 @@ Partial Public Class Form1
                     ' A zero size on either side leaves both size cells plain. Otherwise the
                     ' larger size gets objFontOrig1, which adds an underline: with FileSize 2048
                     ' and FileOrigSize 1024 this left cell is underlined and the right one is not.
-                    If (Not (objSyncJob.FileSize = 0)) And (Not (objSyncJob.FileOrigSize = 0)) Then
+                    If objSyncJob.FileSize <> 0 And objSyncJob.FileOrigSize <> 0 Then
 
                         If objSyncJob.FileSize > objSyncJob.FileOrigSize Then
                             fileitem1(lngItemCount1).SubItems(2).Font = objFontOrig1
@@ -251,7 +251,7 @@ Partial Public Class Form1
                         End If
                     End With
 
-                    If (Not (objSyncJob.FileSize = 0)) And (Not (objSyncJob.FileOrigSize = 0)) Then
+                    If objSyncJob.FileSize <> 0 And objSyncJob.FileOrigSize <> 0 Then
 
                         ' Mirror of the test above: this side shows FileOrigSize, so it is
                         ' underlined when that is the larger.
@@ -322,7 +322,7 @@ Partial Public Class Form1
 
                     ' The side showing FileSize is underlined when it is the larger, the other
                     ' side when FileOrigSize is.
-                    If (Not (objSyncJob.FileSize = 0)) And (Not (objSyncJob.FileOrigSize = 0)) Then
+                    If objSyncJob.FileSize <> 0 And objSyncJob.FileOrigSize <> 0 Then
 
                         If objSyncJob.FileSize > objSyncJob.FileOrigSize Then
                             fileitem2(lngItemCount1).SubItems(2).Font = objFontOrig1
@@ -391,7 +391,7 @@ Partial Public Class Form1
                         End If
                     End With
 
-                    If (Not (objSyncJob.FileSize = 0)) And (Not (objSyncJob.FileOrigSize = 0)) Then
+                    If objSyncJob.FileSize <> 0 And objSyncJob.FileOrigSize <> 0 Then
 
                         If objSyncJob.FileSize < objSyncJob.FileOrigSize Then
                             fileitem1(lngItemCount1).SubItems(2).Font = objFontOrig1
@@ -416,8 +416,8 @@ Partial Public Class Form1
             ReDim Preserve fileitem2(lngSize - 1 - lngItemCount2)
         End If
 
-        lstFolder1.Items.AddRange(fileitem1.ToArray)
-        lstFolder2.Items.AddRange(fileitem2.ToArray)
+        lstFolder1.Items.AddRange(fileitem1)
+        lstFolder2.Items.AddRange(fileitem2)
         lstFolder1.AutoResizeColumns(ColumnHeaderAutoResizeStyle.ColumnContent)
         lstFolder2.AutoResizeColumns(ColumnHeaderAutoResizeStyle.ColumnContent)
 

@@ -469,8 +469,6 @@ Partial Public Class Form1
         Dim strSyncType As String
         Dim strIncluded As String
         Dim strDeleteEnabled As String
-        Dim strAllowDeletions As String
-        Dim strShowLatest As String
         Dim strExclusions As String
         Dim strshadowCopy As String
         Dim strlastRunResult As String = 0

@@ -7,26 +7,16 @@ Partial Public Class Form1
         ' If there is no saved profile, or its file no longer exists, no row is selected.
         If My.Settings.Profile <> "" AndAlso File.Exists(My.Settings.Profile) Then
             Dim theProfileName As String = Path.GetFileNameWithoutExtension(My.Settings.Profile)
-            Dim intColIndex As Integer = 0
-            Dim theLastProfileName As String = ""
-            If theProfileName <> theLastProfileName Then
-                intColIndex = 0
-            End If
-            theLastProfileName = theProfileName
 
-            Dim foundLVI As ListViewItem = New ListViewItem()
+            Dim foundLVI As ListViewItem
             With lstProfiles
                 ' A whole-name search, so "Backup" never selects "Backup2" when that row comes first.
-                foundLVI = .FindItemWithText(theProfileName, True, intColIndex, False)
+                foundLVI = .FindItemWithText(theProfileName, True, 0, False)
                 If Not foundLVI Is Nothing Then
                     .Items(foundLVI.Index).Selected = True
-                    intColIndex = foundLVI.Index + 1
-                Else
-                    intColIndex = 0
                 End If
             End With
 
-            foundLVI = Nothing
             ' This scrolls to the stored index, not to the row just found.
             lstProfiles.EnsureVisible(intLastSelectedProfileIndex)
         End If

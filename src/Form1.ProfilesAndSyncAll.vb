@@ -121,7 +121,7 @@ Partial Public Class Form1
 
     Private Sub bgwSyncAll_ProgressChanged(sender As Object, e As ProgressChangedEventArgs) Handles bgwSyncAll.ProgressChanged
         Select Case e.ProgressPercentage
-            Case = 0
+            Case 0
                 ' UserState is the loop counter of the worker, used as a row index here.
                 ' lstViewCopy must therefore list the profiles in the same order as lstProfiles.
                 lstProfiles.Items.Item(e.UserState).Selected = True
@@ -143,7 +143,7 @@ Partial Public Class Form1
                 My.Settings.Profile = strProfileFolder & "\" & lstProfiles.Items.Item(intLastSelectedProfileIndex).Text & ".cfg"
                 OpenSettings()
                 LoadSettings()
-            Case = 1
+            Case 1
                 ' This checkbox now holds the included flag of the profile loaded by report 0, not
                 ' the one shown before.
                 If chkSyncAllInclude.Checked = True Then
@@ -581,7 +581,7 @@ Partial Public Class Form1
         stringEnumerator = strSelectedClipboard.GetEnumerator
         Do While (stringEnumerator.MoveNext)
             If strFiles <> "" Then strFiles = strFiles & vbCrLf
-            strFiles = strFiles & CStr(stringEnumerator.Current).ToString()
+            strFiles = strFiles & stringEnumerator.Current
         Loop
 
         ' Same rule: nothing is set when no file was collected, and the clipboard stays cleared.
@@ -647,7 +647,7 @@ Partial Public Class Form1
         stringEnumerator = strSelectedClipboard.GetEnumerator
         Do While (stringEnumerator.MoveNext)
             If strAdd <> "" Then strAdd = strAdd & "|"
-            strAdd = strAdd & CStr(stringEnumerator.Current).ToString()
+            strAdd = strAdd & stringEnumerator.Current
         Loop
 
         If strAdd <> "" Then

@@ -113,7 +113,7 @@ Partial Public Class Form1
             strFinal &= (seconds) & " sec"
             If seconds > 1 Then strFinal &= "s"
         End If
-        Return If(strFinal, "")
+        Return strFinal
     End Function
 
     Public Function ConvertMiliSeconds(intMilSec As Integer) As String

@@ -305,7 +305,7 @@ Partial Public Class Form1
         End Try
 
         'update progress bar in taskbar
-        If [Visible] Then
+        If Visible Then
             Try
                 If TaskbarManager.IsPlatformSupported Then
                     If marquee Then

@@ -85,13 +85,7 @@ Partial Public Class Form1
     ''' </summary>
     Dim tmpSelectedFileIDs() As ListViewItem 'Temporary store of selected file IDs in the listview
 
-    ''' <summary>
-    ''' Counts are Long so they match the size totals they sit beside.
-    ''' </summary>
     Dim lngSelectedFileCount As Long 'Number of files selected in the listview
-    Dim lngSelectedFileFolderCount As Long 'Number of folders selected in the listview
-    Dim lngSelectedFileSize As Long 'Size of the selected files in the listview
-    Dim lngSelectedErrors As Long
 
     ''' <summary>
     ''' The array is Nothing until the arguments are stored in it.

@@ -171,7 +171,7 @@ Module General
     ''' removed leaves Archive.
     ''' </summary>
     Public Function RemoveAttribute(ByVal attributes As FileAttributes, ByVal attributesToRemove As FileAttributes) As FileAttributes
-        Return CType(attributes And Not attributesToRemove, FileAttributes)
+        Return attributes And Not attributesToRemove
     End Function
 
     Public Sub LogText(ByVal strText As String)

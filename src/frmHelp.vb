@@ -41,7 +41,7 @@ Public Class frmHelp
 
     Private Sub bgwVersionCheck_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles bgwVersionCheck.DoWork
         WebsiteVersion = GetWebsiteVersion()
-        WebsiteUpgradeAvailable = IsUpdateAvailable(GetWebsiteVersion())
+        WebsiteUpgradeAvailable = IsUpdateAvailable(WebsiteVersion)
     End Sub
 
     ''' <summary>

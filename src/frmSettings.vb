@@ -114,24 +114,24 @@ Public Class frmSettings
         End If
 
         Select Case cboDateSlack.SelectedIndex
-            Case = 0    '2 seconds (recommended)
+            Case 0    '2 seconds (recommended)
                 numDateSlack.Value = 2
                 numDateSlack.Visible = False
                 lblDateSlackSeconds.Visible = False
 
-            Case = 1    '1 hour 2 seconds
+            Case 1    '1 hour 2 seconds
                 ' One hour plus two seconds: 3600 + 2.
                 numDateSlack.Value = 3602
                 numDateSlack.Visible = False
                 lblDateSlackSeconds.Visible = False
 
-            Case = 2    'None
+            Case 2    'None
                 numDateSlack.Value = 0
                 numDateSlack.Visible = False
                 lblDateSlackSeconds.Visible = False
 
             ' Custom keeps whatever value numDateSlack already holds and lets the user edit it.
-            Case = 3    'Custom
+            Case 3    'Custom
                 numDateSlack.Visible = True
                 lblDateSlackSeconds.Visible = True
 
@@ -324,7 +324,7 @@ Public Class frmSettings
     Private Sub bgwVersionCheck_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles bgwVersionCheck.DoWork
 
         WebsiteVersion = GetWebsiteVersion()
-        WebsiteUpgradeAvailable = IsUpdateAvailable(GetWebsiteVersion)
+        WebsiteUpgradeAvailable = IsUpdateAvailable(WebsiteVersion)
 
     End Sub
 
