@@ -24,22 +24,22 @@ Partial Public Class Form1
             ElseIf strStartupArguments(intCounter) = "-type0" Then
                 'Changes the sync type to "Two Way Sync" and store
                 LogText("Command-line: 2 way sync")
-                cboSyncType.SelectedIndex = 0
+                cboSyncType.SelectedIndex = SyncType.syncTwoWay
                 ' Each flag is written straight to the profile with Config.Store, so the change
                 ' lasts beyond this run.
-                Config.SetOption("SyncType", 0)
+                Config.SetOption("SyncType", SyncType.syncTwoWay)
                 Config.Store()
             ElseIf strStartupArguments(intCounter) = "-type1" Then
                 'Changes the sync type to "One Way Sync (F1-F2)" and store
                 LogText("Command-line: 1 way sync (F1-F2)")
-                cboSyncType.SelectedIndex = 1
-                Config.SetOption("SyncType", 1)
+                cboSyncType.SelectedIndex = SyncType.syncOneWay
+                Config.SetOption("SyncType", SyncType.syncOneWay)
                 Config.Store()
             ElseIf strStartupArguments(intCounter) = "-type2" Then
                 'Changes the sync type to "One Way Sync (F2-F1)" and store
                 LogText("Command-line: 1 way sync (F2-F1)")
-                cboSyncType.SelectedIndex = 2
-                Config.SetOption("SyncType", 2)
+                cboSyncType.SelectedIndex = SyncType.syncOneWayReversed
+                Config.SetOption("SyncType", SyncType.syncOneWayReversed)
                 Config.Store()
             ElseIf strStartupArguments(intCounter) = "-delete" Then
                 'Changes Delete behaviour to true and store
@@ -161,7 +161,7 @@ Partial Public Class Form1
 
                 ' The drive serial checks run before the empty and existence checks. A serial
                 ' mismatch stops the compare even when the path itself exists.
-                If IsFolderSerialCorrect(syncer.strFolderPath1, 0) = False Then
+                If IsFolderSerialCorrect(syncer.strFolderPath1, Sync.FolderType.folder1) = False Then
                     LogText("Error - Folder 1's drive serial number (" & Path.GetPathRoot(syncer.strFolderPath1) & ") does not match.")
                     ' Message boxes are skipped during Sync All and command-line runs, so an
                     ' unattended run is never held up waiting for a click.
@@ -175,7 +175,7 @@ Partial Public Class Form1
                     Exit Sub
                 End If
 
-                If IsFolderSerialCorrect(syncer.strFolderPath2, 1) = False Then
+                If IsFolderSerialCorrect(syncer.strFolderPath2, Sync.FolderType.folder2) = False Then
                     LogText("Error - Folder 2's drive serial number (" & Path.GetPathRoot(syncer.strFolderPath2) & ") does not match.")
                     If Not bgwSyncAll.IsBusy And Not bolCommandLineRunAndExit And Not bolCommandLineSyncAllAndExit Then MsgBox("Folder 2's drive serial number (" & Path.GetPathRoot(syncer.strFolderPath2) & ") does not match the one stored upon creation of this sync task." & vbCrLf & vbCrLf & "Possible drive letter change. Check to ensure your folder paths are correct!", vbExclamation)
                     bolSyncAll = False
@@ -264,7 +264,7 @@ Partial Public Class Form1
         Config.Store()
         ' Column 1 of the profile list shows the last run time. intLastSelectedProfileIndex must
         ' point at an existing item.
-        lstProfiles.Items(intLastSelectedProfileIndex).SubItems(1).Text = stlTime
+        lstProfiles.Items(intLastSelectedProfileIndex).SubItems(lstProfilesColumns.lstLastRun).Text = stlTime
         If mnuSyncSync.Text = "Sync" Then
             ' A count of zero means nothing is queued for copying, which is also the case when no
             ' Compare has been run.
@@ -300,9 +300,9 @@ Partial Public Class Form1
             ' under the old type.
             mnuSyncSync.Enabled = False
             Select Case cboSyncType.SelectedIndex
-                Case 0
+                Case SyncType.syncTwoWay
                     'Two Way Sync
-                    Config.SetOption("SyncType", 0)
+                    Config.SetOption("SyncType", SyncType.syncTwoWay)
                     ' Delete is only offered for one-way sync, so two-way forces it off and
                     ' disables the box.
                     chkDelete.Checked = False
@@ -310,9 +310,9 @@ Partial Public Class Form1
                     chkDelete.Text = "Delete files not existing in source"
                     picSyncType.Image = imlSyncType.Images(0)
                     lstProfiles.Items(intLastSelectedProfileIndex).ImageIndex = 0
-                Case 1
+                Case SyncType.syncOneWay
                     'One way sync F1 - F2
-                    Config.SetOption("SyncType", 1)
+                    Config.SetOption("SyncType", SyncType.syncOneWay)
                     chkDelete.Enabled = True
                     chkDelete.Text = "Delete files from F2 that aren't in F1"
                     picSyncType.Image = imlSyncType.Images(1)
@@ -323,9 +323,9 @@ Partial Public Class Form1
                     Else
                         lstProfiles.Items(intLastSelectedProfileIndex).ImageIndex = 1 'No Delete
                     End If
-                Case 2
+                Case SyncType.syncOneWayReversed
                     'One way sync F2 - F1
-                    Config.SetOption("SyncType", 2)
+                    Config.SetOption("SyncType", SyncType.syncOneWayReversed)
                     chkDelete.Enabled = True
                     chkDelete.Text = "Delete files from F1 that aren't in F2"
                     picSyncType.Image = imlSyncType.Images(2)
@@ -359,19 +359,19 @@ Partial Public Class Form1
         chkIncludeSubFolders.Checked = CBool(Config.GetOption("IncludeSubFolders", True))
         bolProfileColourGrade = My.Settings.ProfileColourGrade
         'SyncType
-        Select Case Config.GetOption("SyncType", 0)
-            Case 0
-                cboSyncType.SelectedIndex = 0
+        Select Case Config.GetOption("SyncType", SyncType.syncTwoWay)
+            Case SyncType.syncTwoWay
+                cboSyncType.SelectedIndex = SyncType.syncTwoWay
                 chkDelete.Enabled = False
                 chkDelete.Text = "Delete files not existing in source"
                 picSyncType.Image = imlSyncType.Images(0)
-            Case 1
-                cboSyncType.SelectedIndex = 1
+            Case SyncType.syncOneWay
+                cboSyncType.SelectedIndex = SyncType.syncOneWay
                 chkDelete.Enabled = True
                 chkDelete.Text = "Delete files from F2 that aren't in F1"
                 picSyncType.Image = imlSyncType.Images(1)
-            Case 2
-                cboSyncType.SelectedIndex = 2
+            Case SyncType.syncOneWayReversed
+                cboSyncType.SelectedIndex = SyncType.syncOneWayReversed
                 chkDelete.Enabled = True
                 chkDelete.Text = "Delete files from F1 that aren't in F2"
                 picSyncType.Image = imlSyncType.Images(2)

@@ -30,8 +30,8 @@ Partial Public Class Form1
                     .Path = currFile.FilePath
                     ' FolderFrom and FolderTo use 0 for folder1 and 1 for folder2, matching Source
                     ' and Destination here.
-                    .FolderFrom = 1
-                    .FolderTo = 0
+                    .FolderFrom = Sync.FolderType.folder2
+                    .FolderTo = Sync.FolderType.folder1
                     .FileOperation = Sync.SyncOperation.syncNew
                     .FileModDate = currFile.FileModDate
                     .FileCreateDate = currFile.FileCreateDate
@@ -56,8 +56,8 @@ Partial Public Class Form1
                         .Source = syncer.strFolderPath2 & currFile.FilePath
                         .Destination = syncer.strFolderPath1 & currFile.FilePath
                         .Path = currFile.FilePath
-                        .FolderFrom = 1
-                        .FolderTo = 0
+                        .FolderFrom = Sync.FolderType.folder2
+                        .FolderTo = Sync.FolderType.folder1
                         .FileOperation = Sync.SyncOperation.syncUpdated
                         .FileModDate = currFile.FileModDate
                         .FileCreateDate = currFile.FileCreateDate
@@ -76,8 +76,8 @@ Partial Public Class Form1
                         .Source = syncer.strFolderPath1 & currFile.FilePath
                         .Destination = syncer.strFolderPath2 & currFile.FilePath
                         .Path = currFile.FilePath
-                        .FolderFrom = 0
-                        .FolderTo = 1
+                        .FolderFrom = Sync.FolderType.folder1
+                        .FolderTo = Sync.FolderType.folder2
                         .FileOperation = Sync.SyncOperation.syncUpdated
                         .FileModDate = currFirstCopy(0).FileModDate
                         .FileCreateDate = currFirstCopy(0).FileCreateDate  ' To fix a bug where the file ownership was changed because the file created date was set to now v1.0.13
@@ -97,8 +97,8 @@ Partial Public Class Form1
                         .Source = currFile.FilePath
                         .Destination = currFile.FilePath
                         .Path = currFile.FilePath
-                        .FolderFrom = 0
-                        .FolderTo = 0
+                        .FolderFrom = Sync.FolderType.folder1
+                        .FolderTo = Sync.FolderType.folder1
                         .FileOperation = Sync.SyncOperation.syncUnknown
                         .FileModDate = currFile.FileModDate
                         .FileCreateDate = currFile.FileCreateDate
@@ -142,8 +142,8 @@ Partial Public Class Form1
                     .Source = syncer.strFolderPath1 & currFile.FilePath
                     .Destination = syncer.strFolderPath2 & currFile.FilePath
                     .Path = currFile.FilePath
-                    .FolderFrom = 0
-                    .FolderTo = 1
+                    .FolderFrom = Sync.FolderType.folder1
+                    .FolderTo = Sync.FolderType.folder2
                     .FileOperation = Sync.SyncOperation.syncNew
                     .FileModDate = currFile.FileModDate
                     .FileCreateDate = currFile.FileCreateDate
@@ -165,8 +165,8 @@ Partial Public Class Form1
                         .Source = syncer.strFolderPath1 & currFile.FilePath
                         .Destination = syncer.strFolderPath2 & currFile.FilePath
                         .Path = currFile.FilePath
-                        .FolderFrom = 0
-                        .FolderTo = 1
+                        .FolderFrom = Sync.FolderType.folder1
+                        .FolderTo = Sync.FolderType.folder2
                         .FileOperation = Sync.SyncOperation.syncUpdated
                         .FileModDate = currFile.FileModDate
                         .FileCreateDate = currFile.FileCreateDate
@@ -185,8 +185,8 @@ Partial Public Class Form1
                         .Source = syncer.strFolderPath2 & currFile.FilePath
                         .Destination = syncer.strFolderPath1 & currFile.FilePath
                         .Path = currFile.FilePath
-                        .FolderFrom = 1
-                        .FolderTo = 0
+                        .FolderFrom = Sync.FolderType.folder2
+                        .FolderTo = Sync.FolderType.folder1
                         .FileOperation = Sync.SyncOperation.syncUpdated
                         .FileModDate = currSecondCopy(0).FileModDate
                         .FileCreateDate = currSecondCopy(0).FileCreateDate  ' To fix a bug where the file ownership was changed because the file created date was set to now v1.0.13
@@ -206,8 +206,8 @@ Partial Public Class Form1
                         .Source = currFile.FilePath
                         .Destination = currFile.FilePath
                         .Path = currFile.FilePath
-                        .FolderFrom = 0
-                        .FolderTo = 0
+                        .FolderFrom = Sync.FolderType.folder1
+                        .FolderTo = Sync.FolderType.folder1
                         .FileOperation = Sync.SyncOperation.syncUnknown
                         .FileModDate = currFile.FileModDate
                         .FileCreateDate = currFile.FileCreateDate

@@ -185,9 +185,9 @@ Partial Public Class Form1
             Config.Store()
 
             'Updating the profile list
-            lstProfiles.Items(intLastSelectedProfileIndex).SubItems.Item(5).Text = txtFolder1.Text
+            lstProfiles.Items(intLastSelectedProfileIndex).SubItems.Item(lstProfilesColumns.lstFolder1).Text = txtFolder1.Text
             'colours
-            If bolProfileColourGrade Then lstProfiles.Items(intLastSelectedProfileIndex).SubItems.Item(5).ForeColor = DynamicLetterColour2(txtFolder1.Text)
+            If bolProfileColourGrade Then lstProfiles.Items(intLastSelectedProfileIndex).SubItems.Item(lstProfilesColumns.lstFolder1).ForeColor = DynamicLetterColour2(txtFolder1.Text)
         End If
     End Sub
 
@@ -202,9 +202,9 @@ Partial Public Class Form1
             Config.Store()
 
             'Updating the profile list
-            lstProfiles.Items(intLastSelectedProfileIndex).SubItems.Item(6).Text = txtFolder2.Text
+            lstProfiles.Items(intLastSelectedProfileIndex).SubItems.Item(lstProfilesColumns.lstFolder2).Text = txtFolder2.Text
             'colours
-            If bolProfileColourGrade Then lstProfiles.Items(intLastSelectedProfileIndex).SubItems.Item(6).ForeColor = DynamicLetterColour2(txtFolder2.Text)
+            If bolProfileColourGrade Then lstProfiles.Items(intLastSelectedProfileIndex).SubItems.Item(lstProfilesColumns.lstFolder2).ForeColor = DynamicLetterColour2(txtFolder2.Text)
         End If
     End Sub
 
@@ -243,12 +243,12 @@ Partial Public Class Form1
 
             'update the icon for the profile (if applicable)
             Select Case cboSyncType.SelectedIndex
-                Case 0 'One Way
+                Case SyncType.syncTwoWay
                     lstProfiles.Items(intLastSelectedProfileIndex).ImageIndex = 0
-                Case 1 'sync
+                Case SyncType.syncOneWay
                     If chkDelete.Checked Then lstProfiles.Items(intLastSelectedProfileIndex).ImageIndex = 3 Else lstProfiles.Items(intLastSelectedProfileIndex).ImageIndex = 1
 
-                Case 2 'conditional
+                Case SyncType.syncOneWayReversed
                     If chkDelete.Checked Then lstProfiles.Items(intLastSelectedProfileIndex).ImageIndex = 4 Else lstProfiles.Items(intLastSelectedProfileIndex).ImageIndex = 2
             End Select
         End If

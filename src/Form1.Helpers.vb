@@ -161,15 +161,15 @@ Partial Public Class Form1
 
             Case SyncResult.resultNeutral
                 ' Default black 
-                lstProfiles.Items(intLastSelectedProfileIndex).SubItems(1).ForeColor = General.gblColourBlack
+                lstProfiles.Items(intLastSelectedProfileIndex).SubItems(lstProfilesColumns.lstLastRun).ForeColor = General.gblColourBlack
 
             Case SyncResult.resultSuccess
                 ' Success green
-                lstProfiles.Items(intLastSelectedProfileIndex).SubItems(1).ForeColor = General.gblColourGreen
+                lstProfiles.Items(intLastSelectedProfileIndex).SubItems(lstProfilesColumns.lstLastRun).ForeColor = General.gblColourGreen
 
             Case SyncResult.resultErrors
                 ' Fail Red
-                lstProfiles.Items(intLastSelectedProfileIndex).SubItems(1).ForeColor = General.gblColourRed
+                lstProfiles.Items(intLastSelectedProfileIndex).SubItems(lstProfilesColumns.lstLastRun).ForeColor = General.gblColourRed
 
         End Select
 
@@ -227,7 +227,7 @@ Partial Public Class Form1
             ' The current selected profile had its exclusions changed, so make the user click "Compare" first before a full sync
             mnuSyncSync.Enabled = False
             ' Sub-item 3 is the exclusions column in the profile list.
-            lstProfiles.Items(intLastSelectedProfileIndex).SubItems(3).Text = strExclusionsText
+            lstProfiles.Items(intLastSelectedProfileIndex).SubItems(lstProfilesColumns.lstExclusions).Text = strExclusionsText
 
         End If
 
@@ -273,9 +273,9 @@ Partial Public Class Form1
         Select Case intFolderType
             ' Folder type 0 is folder 1 and type 1 is folder 2. Any other type compares against an
             ' empty stored serial.
-            Case 0
+            Case Sync.FolderType.folder1
                 strDriveSerialStored = Config.GetOption("Folder1Serial", "")
-            Case 1
+            Case Sync.FolderType.folder2
                 strDriveSerialStored = Config.GetOption("Folder2Serial", "")
         End Select
 
@@ -306,7 +306,7 @@ Partial Public Class Form1
             cboSyncType.Enabled = True
             ' Delete is enabled only for sync types other than index 0. Nothing here disables it
             ' again.
-            If cboSyncType.SelectedIndex <> 0 Then
+            If cboSyncType.SelectedIndex <> SyncType.syncTwoWay Then
                 chkDelete.Enabled = True
             End If
             chkShadowCopy.Enabled = True
@@ -574,16 +574,16 @@ Partial Public Class Form1
                 Select Case strlastRunResult
                     Case "Unknown"
                         ' Black
-                        .SubItems(1).ForeColor = General.gblColourBlack
+                        .SubItems(lstProfilesColumns.lstLastRun).ForeColor = General.gblColourBlack
                     Case SyncResult.resultNeutral
                         ' Black
-                        .SubItems(1).ForeColor = General.gblColourBlack
+                        .SubItems(lstProfilesColumns.lstLastRun).ForeColor = General.gblColourBlack
                     Case SyncResult.resultSuccess
                         ' Success = Green
-                        .SubItems(1).ForeColor = General.gblColourGreen
+                        .SubItems(lstProfilesColumns.lstLastRun).ForeColor = General.gblColourGreen
                     Case SyncResult.resultErrors
                         ' Error = red
-                        .SubItems(1).ForeColor = General.gblColourRed
+                        .SubItems(lstProfilesColumns.lstLastRun).ForeColor = General.gblColourRed
                 End Select
 
                 ' Synchronise all folders
@@ -601,21 +601,21 @@ Partial Public Class Form1
 
                 ' Setup the text colours 
                 If strIncluded = "Included" Then
-                    .SubItems(2).ForeColor = General.gblColourGreen
+                    .SubItems(lstProfilesColumns.lstSyncAll).ForeColor = General.gblColourGreen
                 Else
-                    .SubItems(2).ForeColor = General.gblColourRed
+                    .SubItems(lstProfilesColumns.lstSyncAll).ForeColor = General.gblColourRed
                 End If
 
                 If strshadowCopy = "Enabled" Then
-                    .SubItems(4).ForeColor = General.gblColourBlack
+                    .SubItems(lstProfilesColumns.lstShadowCopy).ForeColor = General.gblColourBlack
                 Else
-                    .SubItems(4).ForeColor = General.gblColourGrey
+                    .SubItems(lstProfilesColumns.lstShadowCopy).ForeColor = General.gblColourGrey
                 End If
 
                 ' Setup the folder text colours
                 If bolProfileColourGrade Then
-                    .SubItems(5).ForeColor = ColourGrading.DynamicLetterColour2(strlastOpen1)
-                    .SubItems(6).ForeColor = ColourGrading.DynamicLetterColour2(strlastOpen2)
+                    .SubItems(lstProfilesColumns.lstFolder1).ForeColor = ColourGrading.DynamicLetterColour2(strlastOpen1)
+                    .SubItems(lstProfilesColumns.lstFolder2).ForeColor = ColourGrading.DynamicLetterColour2(strlastOpen2)
                 End If
 
             End With
@@ -647,11 +647,11 @@ Partial Public Class Form1
             ' data. AutoResizeColumns(None) then leaves them as they are.
             lstProfiles.AutoResizeColumns(ColumnHeaderAutoResizeStyle.ColumnContent)
             lstProfiles.AutoResizeColumns(ColumnHeaderAutoResizeStyle.None)
-            colWidth = lstProfiles.Columns(0).Width + lstProfiles.Columns(1).Width + lstProfiles.Columns(2).Width + lstProfiles.Columns(4).Width
+            colWidth = lstProfiles.Columns(lstProfilesColumns.lstName).Width + lstProfiles.Columns(lstProfilesColumns.lstLastRun).Width + lstProfiles.Columns(lstProfilesColumns.lstSyncAll).Width + lstProfiles.Columns(lstProfilesColumns.lstShadowCopy).Width
             ' The division produces a Double. It is rounded to an Integer when assigned to Width.
-            lstProfiles.Columns(3).Width = (((lstWidth - colWidth) / colsWidth) - vsWidth)
-            lstProfiles.Columns(5).Width = (lstWidth - colWidth) / colsWidth
-            lstProfiles.Columns(6).Width = (lstWidth - colWidth) / colsWidth
+            lstProfiles.Columns(lstProfilesColumns.lstExclusions).Width = (((lstWidth - colWidth) / colsWidth) - vsWidth)
+            lstProfiles.Columns(lstProfilesColumns.lstFolder1).Width = (lstWidth - colWidth) / colsWidth
+            lstProfiles.Columns(lstProfilesColumns.lstFolder2).Width = (lstWidth - colWidth) / colsWidth
 
         Catch ex As Exception
             General.LogText("Error - Resising profile columns failed: " & ex.Message)
@@ -690,11 +690,11 @@ Partial Public Class Form1
             ' If a delete is required then set the deleted property to true (so the GUI can add a strikethrough)
             Select Case intSyncType
                 Case SyncType.syncOneWay
-                    If (sourceFolder = 1 AndAlso (bolDeleteFiles = True And fileOp = Sync.SyncOperation.syncNew)) Then
+                    If (sourceFolder = Sync.FolderType.folder2 AndAlso (bolDeleteFiles = True And fileOp = Sync.SyncOperation.syncNew)) Then
                         IsDeleted = True
                     End If
                 Case SyncType.syncOneWayReversed
-                    If (sourceFolder = 0 AndAlso (bolDeleteFiles = True And fileOp = Sync.SyncOperation.syncNew)) Then
+                    If (sourceFolder = Sync.FolderType.folder1 AndAlso (bolDeleteFiles = True And fileOp = Sync.SyncOperation.syncNew)) Then
                         IsDeleted = True
                     End If
             End Select
@@ -710,7 +710,7 @@ Partial Public Class Form1
                     End If
                     AddToSyncCount = True
                 Case SyncType.syncOneWay
-                    If sourceFolder = 0 Then
+                    If sourceFolder = Sync.FolderType.folder1 Then
                         If dontIncreaseCounters = False Then
                             Interlocked.Add(lngFolderSyncSize, filSize)
                             Interlocked.Increment(filCountActual)
@@ -734,7 +734,7 @@ Partial Public Class Form1
                 Case SyncType.syncOneWayReversed
                     ' This mirrors the one-way case with the folders swapped: folder 1 is the
                     ' source, and new files in folder 0 count only when deletions are on.
-                    If sourceFolder = 1 Then
+                    If sourceFolder = Sync.FolderType.folder2 Then
                         If dontIncreaseCounters = False Then
                             Interlocked.Add(lngFolderSyncSize, filSize)
                             Interlocked.Increment(filCountActual)

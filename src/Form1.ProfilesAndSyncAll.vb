@@ -298,12 +298,12 @@ Partial Public Class Form1
     Private Sub picSyncType_Click(sender As Object, e As EventArgs) Handles picSyncType.Click
         Select Case cboSyncType.SelectedIndex
             ' Cycles 0 -> 1 -> 2 -> 0. With no item selected (index -1) nothing changes.
-            Case 0
-                cboSyncType.SelectedIndex = 1
-            Case 1
-                cboSyncType.SelectedIndex = 2
-            Case 2
-                cboSyncType.SelectedIndex = 0
+            Case SyncType.syncTwoWay
+                cboSyncType.SelectedIndex = SyncType.syncOneWay
+            Case SyncType.syncOneWay
+                cboSyncType.SelectedIndex = SyncType.syncOneWayReversed
+            Case SyncType.syncOneWayReversed
+                cboSyncType.SelectedIndex = SyncType.syncTwoWay
         End Select
     End Sub
 
@@ -314,11 +314,11 @@ Partial Public Class Form1
             CustomConfig.Config.SetOption("SyncAllInclude", chkSyncAllInclude.Checked)
             CustomConfig.Config.Store()
             If chkSyncAllInclude.Checked = True Then
-                lstProfiles.Items.Item(intLastSelectedProfileIndex).SubItems(2).Text = "Included"
-                lstProfiles.Items.Item(intLastSelectedProfileIndex).SubItems(2).ForeColor = gblColourGreen
+                lstProfiles.Items.Item(intLastSelectedProfileIndex).SubItems(lstProfilesColumns.lstSyncAll).Text = "Included"
+                lstProfiles.Items.Item(intLastSelectedProfileIndex).SubItems(lstProfilesColumns.lstSyncAll).ForeColor = gblColourGreen
             Else
-                lstProfiles.Items.Item(intLastSelectedProfileIndex).SubItems(2).Text = "Excluded"
-                lstProfiles.Items.Item(intLastSelectedProfileIndex).SubItems(2).ForeColor = gblColourRed
+                lstProfiles.Items.Item(intLastSelectedProfileIndex).SubItems(lstProfilesColumns.lstSyncAll).Text = "Excluded"
+                lstProfiles.Items.Item(intLastSelectedProfileIndex).SubItems(lstProfilesColumns.lstSyncAll).ForeColor = gblColourRed
             End If
         End If
 
@@ -388,13 +388,13 @@ Partial Public Class Form1
     Private Sub ToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItem1.Click
         If lstProfiles.SelectedItems.Count = 0 Then Exit Sub
         Clipboard.Clear()
-        Clipboard.SetText(lstProfiles.Items.Item(intLastSelectedProfileIndex).SubItems(5).Text)
+        Clipboard.SetText(lstProfiles.Items.Item(intLastSelectedProfileIndex).SubItems(lstProfilesColumns.lstFolder1).Text)
     End Sub
 
     Private Sub ToolStripMenuItem2_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItem2.Click
         If lstProfiles.SelectedItems.Count = 0 Then Exit Sub
         Clipboard.Clear()
-        Clipboard.SetText(lstProfiles.Items.Item(intLastSelectedProfileIndex).SubItems(6).Text)
+        Clipboard.SetText(lstProfiles.Items.Item(intLastSelectedProfileIndex).SubItems(lstProfilesColumns.lstFolder2).Text)
     End Sub
 
     Private Sub ToolStripMenuItem3_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItem3.Click
@@ -402,7 +402,7 @@ Partial Public Class Form1
 
         If lstProfiles.SelectedItems.Count = 0 Then Exit Sub
 
-        strExclusions = lstProfiles.Items.Item(intLastSelectedProfileIndex).SubItems(3).Text
+        strExclusions = lstProfiles.Items.Item(intLastSelectedProfileIndex).SubItems(lstProfilesColumns.lstExclusions).Text
 
         Clipboard.Clear()
         ' Clipboard.SetText throws on an empty string, so an empty exclusion list leaves the
@@ -428,7 +428,7 @@ Partial Public Class Form1
     Private Sub ToolStripMenuItem4_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItem4.Click
         Try
             If lstProfiles.SelectedItems.Count = 0 Then Exit Sub
-            Process.Start("explorer", """" & lstProfiles.Items(intLastSelectedProfileIndex).SubItems(5).Text & """")
+            Process.Start("explorer", """" & lstProfiles.Items(intLastSelectedProfileIndex).SubItems(lstProfilesColumns.lstFolder1).Text & """")
 
         Catch ex As Exception
             MsgBox("Error browsing to path: " & Err.Description, vbCritical)
@@ -438,7 +438,7 @@ Partial Public Class Form1
     Private Sub ToolStripMenuItem5_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItem5.Click
         Try
             If lstProfiles.SelectedItems.Count = 0 Then Exit Sub
-            Process.Start("explorer", """" & lstProfiles.Items(intLastSelectedProfileIndex).SubItems(6).Text & """")
+            Process.Start("explorer", """" & lstProfiles.Items(intLastSelectedProfileIndex).SubItems(lstProfilesColumns.lstFolder2).Text & """")
 
         Catch ex As Exception
             MsgBox("Error browsing to path: " & Err.Description, vbCritical)
@@ -452,11 +452,11 @@ Partial Public Class Form1
             CustomConfig.Config.SetOption("ShadowCopy", chkShadowCopy.Checked)
             CustomConfig.Config.Store()
             If chkShadowCopy.Checked = True Then
-                lstProfiles.Items.Item(intLastSelectedProfileIndex).SubItems(4).Text = "Enabled"
-                lstProfiles.Items.Item(intLastSelectedProfileIndex).SubItems(4).ForeColor = gblColourBlack
+                lstProfiles.Items.Item(intLastSelectedProfileIndex).SubItems(lstProfilesColumns.lstShadowCopy).Text = "Enabled"
+                lstProfiles.Items.Item(intLastSelectedProfileIndex).SubItems(lstProfilesColumns.lstShadowCopy).ForeColor = gblColourBlack
             Else
-                lstProfiles.Items.Item(intLastSelectedProfileIndex).SubItems(4).Text = "Disabled"
-                lstProfiles.Items.Item(intLastSelectedProfileIndex).SubItems(4).ForeColor = gblColourGrey
+                lstProfiles.Items.Item(intLastSelectedProfileIndex).SubItems(lstProfilesColumns.lstShadowCopy).Text = "Disabled"
+                lstProfiles.Items.Item(intLastSelectedProfileIndex).SubItems(lstProfilesColumns.lstShadowCopy).ForeColor = gblColourGrey
             End If
         End If
     End Sub
@@ -468,17 +468,17 @@ Partial Public Class Form1
 
         ' SyncType is compared as the strings "0", "1" and "2". Any other stored value starts no
         ' shadow copy and logs nothing. Types 1 and 2 each pass only one folder.
-        If strType = CStr(0) Then
+        If strType = CStr(SyncType.syncTwoWay) Then
             If ShadowCopyInitialise(syncer.Folder1, syncer.Folder2) = False Then
                 LogText("Error - failed to initialise ShadowCopy.")
                 Exit Sub
             End If
-        ElseIf strType = CStr(1) Then
+        ElseIf strType = CStr(SyncType.syncOneWay) Then
             If ShadowCopyInitialise(syncer.Folder1, "") = False Then
                 LogText("Error - failed to initialise ShadowCopy.")
                 Exit Sub
             End If
-        ElseIf strType = CStr(2) Then
+        ElseIf strType = CStr(SyncType.syncOneWayReversed) Then
             If ShadowCopyInitialise(syncer.Folder2, "") = False Then
                 LogText("Error - failed to initialise ShadowCopy.")
                 Exit Sub
@@ -664,7 +664,7 @@ Partial Public Class Form1
         LoadExclusionsCombo()
         ' Column 3 of the profile row mirrors the exclusion text. The "copy exclusions" menu reads
         ' it from there.
-        lstProfiles.Items.Item(intLastSelectedProfileIndex).SubItems(3).Text = strExclusionsText
+        lstProfiles.Items.Item(intLastSelectedProfileIndex).SubItems(lstProfilesColumns.lstExclusions).Text = strExclusionsText
 
         SetStatus(CStr(intSelectedFilesGood) & " files added to the exclusion list. Run another 'Compare' to see the results.", False, False, False)
     End Sub

@@ -121,7 +121,7 @@ Partial Public Class Form1
                     Else
 
                         'action for copy, skip, or delete
-                        If CustomConfig.Config.GetOption("SyncType", "") = 0 Or (CustomConfig.Config.GetOption("SyncType", "") = 1 And SyncJob.FolderFrom = 0) Or (CustomConfig.Config.GetOption("SyncType", "") = 2 And SyncJob.FolderFrom = 1) Then
+                        If CustomConfig.Config.GetOption("SyncType", "") = SyncType.syncTwoWay Or (CustomConfig.Config.GetOption("SyncType", "") = SyncType.syncOneWay And SyncJob.FolderFrom = Sync.FolderType.folder1) Or (CustomConfig.Config.GetOption("SyncType", "") = SyncType.syncOneWayReversed And SyncJob.FolderFrom = Sync.FolderType.folder2) Then
                             'copy / update file
 
                             'report progress to file copy datagridview
