@@ -258,13 +258,13 @@ Partial Public Class Form1
         bolIncludeSubFolders = chkIncludeSubFolders.Checked
         ' This is stored before the Sync/Cancel check, so every call updates LastRun, including a
         ' cancel or a run with nothing to copy.
-        Dim stlTime = Now
+        Dim dteLastRun = Now
         'Store last run
-        Config.SetOption("LastRun", stlTime)
+        Config.SetOption("LastRun", dteLastRun)
         Config.Store()
         ' Column 1 of the profile list shows the last run time. intLastSelectedProfileIndex must
         ' point at an existing item.
-        lstProfiles.Items(intLastSelectedProfileIndex).SubItems(lstProfilesColumns.lstLastRun).Text = stlTime
+        lstProfiles.Items(intLastSelectedProfileIndex).SubItems(lstProfilesColumns.lstLastRun).Text = dteLastRun
         If mnuSyncSync.Text = "Sync" Then
             ' A count of zero means nothing is queued for copying, which is also the case when no
             ' Compare has been run.

@@ -70,12 +70,12 @@ Partial Public Class Form1
         If bgwExcludeFilesTemp.CancellationPending Then Exit Sub
         ' tmpSelectedFileIDs must be set before the worker starts, because UBound throws on an
         ' unset array.
-        For i8 As Integer = 0 To UBound(tmpSelectedFileIDs)
+        For i As Integer = 0 To UBound(tmpSelectedFileIDs)
             If bgwExcludeFilesTemp.CancellationPending Then Exit For
             ' Items with empty text are skipped and are not counted.
-            If tmpSelectedFileIDs(i8).Text <> "" Then
+            If tmpSelectedFileIDs(i).Text <> "" Then
                 lngSelectedFileCount += 1
-                strSelectedFilePath = tmpSelectedFileIDs(i8).Text
+                strSelectedFilePath = tmpSelectedFileIDs(i).Text
 
                 ' A failing file is counted and its path noted. The loop continues with the next
                 ' item, so one bad file does not stop the batch.

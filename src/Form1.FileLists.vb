@@ -10,9 +10,9 @@ Partial Public Class Form1
     ''' flags. Pass True to report the elapsed time in the status strip when done.
     ''' </summary>
     Private Sub LoadListViewFolders(Optional bolDisplayFinishStatus As Boolean = False)
-        Dim objSync As Stopwatch = New Stopwatch()
+        Dim stpWatchLoad As Stopwatch = New Stopwatch()
 
-        objSync.Start()
+        stpWatchLoad.Start()
         Call SetStatus("Loading file lists into view...", False, False, False)
 
         ' The form's thread stays busy until the lists are filled, so the strip is repainted now
@@ -27,19 +27,19 @@ Partial Public Class Form1
         lstFolder1.Items.Clear()
         lstFolder2.Items.Clear()
 
-        Dim lngItemCount1 As Integer = 0
-        Dim lngItemCount2 As Integer = 0
+        Dim intRowCount As Integer = 0
+        Dim intHiddenCount As Integer = 0
 
-        Dim objFontOrig1 As Font = New Font(lstFolder1.Font, lstFolder1.Font.Style Or FontStyle.Underline)
-        Dim objFontBold1 As Font = New Font(lstFolder1.Font, lstFolder1.Font.Style Or FontStyle.Bold)
+        Dim objFontUnderline As Font = New Font(lstFolder1.Font, lstFolder1.Font.Style Or FontStyle.Underline)
+        Dim objFontBold As Font = New Font(lstFolder1.Font, lstFolder1.Font.Style Or FontStyle.Bold)
 
-        Dim lngSize As Integer = syncer.lstSyncJob.Distinct().Count()
+        Dim intJobCount As Integer = syncer.lstSyncJob.Distinct().Count()
 
         ' Both arrays are sized for every distinct job and indexed by the same counter,
-        ' lngItemCount1, so row N of one list always pairs with row N of the other. Hidden jobs
+        ' intRowCount, so row N of one list always pairs with row N of the other. Hidden jobs
         ' leave unused slots at the end, which are trimmed below.
-        Dim fileitem1(lngSize - 1) As ListViewItem
-        Dim fileitem2(lngSize - 1) As ListViewItem
+        Dim fileitem1(intJobCount - 1) As ListViewItem
+        Dim fileitem2(intJobCount - 1) As ListViewItem
 
         Dim bolRowAdd As Boolean = True
 
@@ -49,7 +49,7 @@ Partial Public Class Form1
             Case 0
                 If sortedAsc Then
                     ' Distinct keeps first-occurrence order, so the sort survives. It must stay in
-                    ' step with the Distinct used for lngSize, or the arrays would be sized
+                    ' step with the Distinct used for intJobCount, or the arrays would be sized
                     ' wrongly. Columns 0 to 3 sort by path, modified date, size and extension, in
                     ' the order of the list columns.
                     lstSort.AddRange(syncer.lstSyncJob.OrderBy(Function(x) x.Path).Distinct())
@@ -95,9 +95,9 @@ Partial Public Class Form1
             If bolRowAdd Then
 
                 If objSyncJob.FolderFrom = Sync.FolderType.folder1 Then
-                    fileitem1(lngItemCount1) = New ListViewItem()
+                    fileitem1(intRowCount) = New ListViewItem()
 
-                    With fileitem1(lngItemCount1)
+                    With fileitem1(intRowCount)
                         ' Without this, the per-cell ForeColor and Font set below would be ignored
                         ' and every cell would take the item's style.
                         .UseItemStyleForSubItems = False
@@ -148,7 +148,7 @@ Partial Public Class Form1
 
                             If objSyncJob.Deleted And Not objSyncJob.Excluded Then
                                 .ForeColor = gblColourRed
-                                .Font = objFontBold1
+                                .Font = objFontBold
                                 .SubItems(0).ForeColor = gblColourRed
                                 .SubItems(1).ForeColor = gblColourRed
                                 .SubItems(2).ForeColor = gblColourRed
@@ -166,21 +166,21 @@ Partial Public Class Form1
 
 
                     ' A zero size on either side leaves both size cells plain. Otherwise the
-                    ' larger size gets objFontOrig1, which adds an underline: with FileSize 2048
+                    ' larger size gets objFontUnderline, which adds an underline: with FileSize 2048
                     ' and FileOrigSize 1024 this left cell is underlined and the right one is not.
                     If objSyncJob.FileSize <> 0 And objSyncJob.FileOrigSize <> 0 Then
 
                         If objSyncJob.FileSize > objSyncJob.FileOrigSize Then
-                            fileitem1(lngItemCount1).SubItems(2).Font = objFontOrig1
+                            fileitem1(intRowCount).SubItems(2).Font = objFontUnderline
                         End If
 
                     End If
 
                     ' The opposite list gets the matching row: blank for a new file, or the
                     ' original date and size for an updated or unknown one.
-                    fileitem2(lngItemCount1) = New ListViewItem()
+                    fileitem2(intRowCount) = New ListViewItem()
 
-                    With fileitem2(lngItemCount1)
+                    With fileitem2(intRowCount)
                         .UseItemStyleForSubItems = False
                         Select Case objSyncJob.FileOperation
                             Case Sync.SyncOperation.syncNew
@@ -200,7 +200,7 @@ Partial Public Class Form1
                                 .SubItems.Add(objSyncJob.FileOrigModDate)
                                 .SubItems.Add(ConvertBytes(objSyncJob.FileOrigSize.ToString))
                                 .ImageIndex = 0
-                                .Font = objFontBold1
+                                .Font = objFontBold
                                 .SubItems.Add(objSyncJob.Extension)
                             Case Sync.SyncOperation.syncUnknown
                                 .Text = objSyncJob.Path
@@ -235,7 +235,7 @@ Partial Public Class Form1
 
                             If objSyncJob.Deleted And objSyncJob.Excluded = False Then
                                 .ForeColor = gblColourRed
-                                .Font = objFontBold1
+                                .Font = objFontBold
                                 .SubItems(0).ForeColor = gblColourRed
                                 .SubItems(1).ForeColor = gblColourRed
                                 .SubItems(2).ForeColor = gblColourRed
@@ -256,7 +256,7 @@ Partial Public Class Form1
                         ' Mirror of the test above: this side shows FileOrigSize, so it is
                         ' underlined when that is the larger.
                         If objSyncJob.FileSize < objSyncJob.FileOrigSize Then
-                            fileitem2(lngItemCount1).SubItems(2).Font = objFontOrig1
+                            fileitem2(intRowCount).SubItems(2).Font = objFontUnderline
                         End If
 
                     End If
@@ -266,9 +266,9 @@ Partial Public Class Form1
                     ' Job from folder2: the same pair of rows, mirrored, with the current file on
                     ' the right and image indices 3 and 2 in place of 1 and 0 for new and updated.
                     ' Here unknown jobs take the folder colour like any other.
-                    fileitem2(lngItemCount1) = New ListViewItem()
+                    fileitem2(intRowCount) = New ListViewItem()
 
-                    With fileitem2(lngItemCount1)
+                    With fileitem2(intRowCount)
                         .UseItemStyleForSubItems = False
                         .Text = objSyncJob.Path
                         .SubItems.Add(objSyncJob.FileModDate)
@@ -305,7 +305,7 @@ Partial Public Class Form1
 
                         If objSyncJob.Deleted And objSyncJob.Excluded = False Then
                             .ForeColor = gblColourRed
-                            .Font = objFontBold1
+                            .Font = objFontBold
                             .SubItems(0).ForeColor = gblColourRed
                             .SubItems(1).ForeColor = gblColourRed
                             .SubItems(2).ForeColor = gblColourRed
@@ -325,14 +325,14 @@ Partial Public Class Form1
                     If objSyncJob.FileSize <> 0 And objSyncJob.FileOrigSize <> 0 Then
 
                         If objSyncJob.FileSize > objSyncJob.FileOrigSize Then
-                            fileitem2(lngItemCount1).SubItems(2).Font = objFontOrig1
+                            fileitem2(intRowCount).SubItems(2).Font = objFontUnderline
                         End If
 
                     End If
 
-                    fileitem1(lngItemCount1) = New ListViewItem()
+                    fileitem1(intRowCount) = New ListViewItem()
 
-                    With fileitem1(lngItemCount1)
+                    With fileitem1(intRowCount)
                         .UseItemStyleForSubItems = False
                         Select Case objSyncJob.FileOperation
                             Case Sync.SyncOperation.syncNew
@@ -350,7 +350,7 @@ Partial Public Class Form1
                                 .SubItems.Add(objSyncJob.FileOrigModDate)
                                 .SubItems.Add(ConvertBytes(objSyncJob.FileOrigSize.ToString))
                                 .ImageIndex = 2
-                                .Font = objFontBold1
+                                .Font = objFontBold
                                 .SubItems.Add(objSyncJob.Extension)
                             Case Sync.SyncOperation.syncUnknown
                                 .Text = objSyncJob.Path
@@ -377,7 +377,7 @@ Partial Public Class Form1
 
                         If objSyncJob.Deleted And objSyncJob.Excluded = False Then
                             .ForeColor = gblColourRed
-                            .Font = objFontBold1
+                            .Font = objFontBold
                             .SubItems(0).ForeColor = gblColourRed
                             .SubItems(1).ForeColor = gblColourRed
                             .SubItems(2).ForeColor = gblColourRed
@@ -394,7 +394,7 @@ Partial Public Class Form1
                     If objSyncJob.FileSize <> 0 And objSyncJob.FileOrigSize <> 0 Then
 
                         If objSyncJob.FileSize < objSyncJob.FileOrigSize Then
-                            fileitem1(lngItemCount1).SubItems(2).Font = objFontOrig1
+                            fileitem1(intRowCount).SubItems(2).Font = objFontUnderline
                         End If
 
                     End If
@@ -402,18 +402,18 @@ Partial Public Class Form1
                 End If
 
                 ' Counted once per shown job, since each job fills one row in each list.
-                lngItemCount1 = lngItemCount1 + 1
+                intRowCount = intRowCount + 1
             Else
-                lngItemCount2 = lngItemCount2 + 1
+                intHiddenCount = intHiddenCount + 1
             End If
         Next
 
         If Not bolShowSkipped Or Not bolShowNew Or Not bolShowUpdated Or Not bolShowDeleted Then
-            ' lngItemCount2 counts hidden jobs, so the arrays shrink to the shown rows only. With
+            ' intHiddenCount counts hidden jobs, so the arrays shrink to the shown rows only. With
             ' 10 jobs and 3 hidden, the upper bound becomes 6, leaving 7 items. The trim runs only
             ' when a filter is off, because with every kind shown no job is hidden.
-            ReDim Preserve fileitem1(lngSize - 1 - lngItemCount2)
-            ReDim Preserve fileitem2(lngSize - 1 - lngItemCount2)
+            ReDim Preserve fileitem1(intJobCount - 1 - intHiddenCount)
+            ReDim Preserve fileitem2(intJobCount - 1 - intHiddenCount)
         End If
 
         lstFolder1.Items.AddRange(fileitem1)
@@ -432,10 +432,10 @@ Partial Public Class Form1
         lstFolder1.EndUpdate()
         lstFolder2.EndUpdate()
 
-        objSync.Stop()
+        stpWatchLoad.Stop()
 
         If bolDisplayFinishStatus Then
-            Call SetStatus("File lists refreshed in " & ConvertMiliSeconds(CInt(objSync.ElapsedMilliseconds)) & ".", False, False, False)
+            Call SetStatus("File lists refreshed in " & ConvertMiliSeconds(CInt(stpWatchLoad.ElapsedMilliseconds)) & ".", False, False, False)
             Call StatusStrip1.Refresh()
         End If
     End Sub

@@ -28,7 +28,7 @@ Partial Public Class Form1
 
     Private Sub SetupColumnIcon()
 
-        Dim intFolder As Integer
+        Dim intColumn As Integer
 
         ' A stored sort column beyond the column count makes the icon lines fail. On Error Resume
         ' Next skips them, leaving no sort icon.
@@ -38,13 +38,13 @@ Partial Public Class Form1
         sortedAsc = CBool(Config.GetOption("SortAsc", True))
 
         ' Set the new column..
-        For intFolder = 0 To lstFolder1.Columns.Count - 1
-            lstFolder1.Columns(intFolder).ImageIndex = -1
-            lstFolder1.Columns(intFolder).TextAlign = HorizontalAlignment.Left
+        For intColumn = 0 To lstFolder1.Columns.Count - 1
+            lstFolder1.Columns(intColumn).ImageIndex = -1
+            lstFolder1.Columns(intColumn).TextAlign = HorizontalAlignment.Left
         Next
-        For intFolder = 0 To lstFolder2.Columns.Count - 1
-            lstFolder2.Columns(intFolder).ImageIndex = -1
-            lstFolder2.Columns(intFolder).TextAlign = HorizontalAlignment.Left
+        For intColumn = 0 To lstFolder2.Columns.Count - 1
+            lstFolder2.Columns(intColumn).ImageIndex = -1
+            lstFolder2.Columns(intColumn).TextAlign = HorizontalAlignment.Left
         Next
 
         If sortedAsc = True Then
@@ -59,7 +59,7 @@ Partial Public Class Form1
     End Sub
     Private Sub SetupProfileColumnIcon()
 
-        Dim intFolder As Integer
+        Dim intColumn As Integer
 
         On Error Resume Next
 
@@ -69,9 +69,9 @@ Partial Public Class Form1
         sortedProfileAsc = My.Settings!SortProfileAsc
 
         ' Set the new column..
-        For intFolder = 0 To lstProfiles.Columns.Count - 1
-            lstProfiles.Columns(intFolder).ImageIndex = -1
-            lstProfiles.Columns(intFolder).TextAlign = HorizontalAlignment.Left
+        For intColumn = 0 To lstProfiles.Columns.Count - 1
+            lstProfiles.Columns(intColumn).ImageIndex = -1
+            lstProfiles.Columns(intColumn).TextAlign = HorizontalAlignment.Left
         Next
 
         If sortedProfileAsc = True Then
@@ -263,7 +263,7 @@ Partial Public Class Form1
         End If
 
     End Sub
-    Private Function IsFolderSerialCorrect(strFolder As String, intFolderType As Integer)
+    Private Function IsFolderSerialCorrect(strFolder As String, intFolderType As Integer) As Boolean
 
         ' Compare the stored drive serial number with the current number. Returns true/false
         Dim strDriveSerialActual As String = General.GetDriveSerialNumber(strFolder)

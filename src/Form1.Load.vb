@@ -54,15 +54,15 @@ Partial Public Class Form1
         tempImageList.ImageSize = New Size(newWidth, newHeight)
 
         ' Resize each image and add it to the temporary ImageList
-        For Each imgx As Image In imageList.Images
-            tempImageList.Images.Add(ResizeImageWithAlpha(imgx, newWidth, newHeight))
+        For Each imgOriginal As Image In imageList.Images
+            tempImageList.Images.Add(ResizeImageWithAlpha(imgOriginal, newWidth, newHeight))
         Next
         imageList.Images.Clear()
         ' The new size is set before re-adding, because an ImageList draws every added image at
         ' its ImageSize.
         imageList.ImageSize = New Size(newWidth, newHeight)
-        For Each img2 As Image In tempImageList.Images
-            imageList.Images.Add(img2)
+        For Each imgResized As Image In tempImageList.Images
+            imageList.Images.Add(imgResized)
         Next
         tempImageList.Dispose()
     End Sub

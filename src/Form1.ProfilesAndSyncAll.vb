@@ -445,7 +445,7 @@ Partial Public Class Form1
         End Try
     End Sub
 
-    Private Sub chkShadowCopy_CheckedChanged_1(sender As Object, e As EventArgs) Handles chkShadowCopy.CheckedChanged
+    Private Sub chkShadowCopy_CheckedChanged(sender As Object, e As EventArgs) Handles chkShadowCopy.CheckedChanged
         ' Same guard as the include checkbox. Column 4 of the profile row shows the shadow copy
         ' state.
         If bolFormIsLoaded = True Then

@@ -416,8 +416,8 @@ Partial Public Class Form1
             'carry out action
             If lstFolder1.SelectedItems.Count > 0 AndAlso lstFolder1.SelectedIndices(0) < lstFolder2.Items.Count Then
                 lstFolder2.SelectedItems.Clear()
-                For Each ith In lstFolder1.SelectedIndices
-                    lstFolder2.Items(ith).Selected = True
+                For Each intIndex In lstFolder1.SelectedIndices
+                    lstFolder2.Items(intIndex).Selected = True
                 Next
             End If
             bolLstViewSelectionChanging = False
@@ -431,8 +431,8 @@ Partial Public Class Form1
             'carry out action
             If lstFolder2.SelectedItems.Count > 0 AndAlso lstFolder2.SelectedIndices(0) < lstFolder1.Items.Count Then
                 lstFolder1.SelectedItems.Clear()
-                For Each ith In lstFolder2.SelectedIndices
-                    lstFolder1.Items(ith).Selected = True
+                For Each intIndex In lstFolder2.SelectedIndices
+                    lstFolder1.Items(intIndex).Selected = True
                 Next
             End If
             bolLstViewSelectionChanging = False

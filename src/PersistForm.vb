@@ -3,19 +3,19 @@
 ''' name, such as "Form1_Width". A stored -1 means no value has been saved yet.
 ''' </summary>
 Public Class PersistForm
-    Private _strForm As Form
+    Private _frmForm As Form
     Private _bolIsLoaded As Boolean = False
 
     Public Sub New(ByVal theForm As Form)
-        _strForm = theForm
+        _frmForm = theForm
     End Sub
 
     Public Property Form As Form
         Set(value As Form)
-            _strForm = value
+            _frmForm = value
         End Set
         Get
-            Return _strForm
+            Return _frmForm
         End Get
     End Property
 
@@ -25,7 +25,7 @@ Public Class PersistForm
     ''' </summary>
     Public Sub LoadStateSetting()
         On Error Resume Next
-        _formStateLoad(_strForm)
+        _formStateLoad(_frmForm)
     End Sub
 
     ''' <summary>
@@ -34,9 +34,9 @@ Public Class PersistForm
     ''' </summary>
     Public Sub LoadSettings(Optional skipStateLoad As Boolean = True)
         On Error Resume Next
-        _formSizeLoad(_strForm)
-        _formPositionLoad(_strForm)
-        If Not skipStateLoad Then _formStateLoad(_strForm)
+        _formSizeLoad(_frmForm)
+        _formPositionLoad(_frmForm)
+        If Not skipStateLoad Then _formStateLoad(_frmForm)
         _bolIsLoaded = True
         Return
     End Sub
@@ -46,9 +46,9 @@ Public Class PersistForm
         ' Saving only happens after LoadSettings, so a form that was never restored does not
         ' overwrite the stored values with its designer size.
         If _bolIsLoaded Then
-            _formPositionSave(_strForm)
-            _formSizeSave(_strForm)
-            _formStateSave(_strForm)
+            _formPositionSave(_frmForm)
+            _formSizeSave(_frmForm)
+            _formStateSave(_frmForm)
             ' Without this flag the values change only in memory until My.Settings.Save runs
             ' somewhere else.
             If SaveSettingsToDisk Then My.Settings.Save()

@@ -131,15 +131,15 @@ Private Function CopyFileEx(<MarshalAsAttribute(UnmanagedType.VBByRefStr)> _
 
             gSnapshotSet = oVSS.StartSnapshotSet()
 
-            Dim bolTraceOne As Boolean = False
-            Dim bolTraceTwo As Boolean = False
+            Dim bolVolumeAdded As Boolean = False
+            Dim bolVolume2Added As Boolean = False
 
             ' The root name, such as "C:\", is the prefix that ShadowCopyCopy replaces.
             sVolume = FiSrc.Directory.Root.Name
 
             Try
                 gSnapshot = oVSS.AddToSnapshotSet(sVolume, Guid.Empty)
-                bolTraceOne = True
+                bolVolumeAdded = True
             Catch ex As Exception
                 LogText("Error - ShadowCopy could not snapshot " & sVolume)
             End Try
@@ -152,7 +152,7 @@ Private Function CopyFileEx(<MarshalAsAttribute(UnmanagedType.VBByRefStr)> _
 
                     Try
                         gSnapshot2 = oVSS.AddToSnapshotSet(sVolume2, Guid.Empty)
-                        bolTraceTwo = True
+                        bolVolume2Added = True
                     Catch ex As Exception
                         LogText("Error - ShadowCopy could not snapshot " & sVolume2)
                     End Try
@@ -163,7 +163,7 @@ Private Function CopyFileEx(<MarshalAsAttribute(UnmanagedType.VBByRefStr)> _
 
             ' No volume joined the set, so everything is torn down and the not-supported flag is
             ' raised. The function still returns True.
-            If bolTraceOne = False And bolTraceTwo = False Then
+            If bolVolumeAdded = False And bolVolume2Added = False Then
                 bolShadowCopyReady = False
                 bolShadowCopyNotSupported = True
                 ShadowCopyDispose(True)

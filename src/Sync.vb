@@ -74,7 +74,7 @@ Public Class Sync
         ''' must expose Path.
         ''' </summary>
         Public Overrides Function Equals(other As Object) As Boolean
-            Return [String].Equals(Me.Path, other.Path, StringComparison.CurrentCultureIgnoreCase)
+            Return String.Equals(Me.Path, other.Path, StringComparison.CurrentCultureIgnoreCase)
         End Function
 
         Public Overrides Function GetHashCode() As Integer

@@ -12,7 +12,7 @@ Public Class frmLogView
     Dim intFound As Integer = -1
     Dim intError As Integer = -1
     Dim strErrorText As String = "Error"
-    Dim txtLogContents As String = ""
+    Dim strLogContents As String = ""
     Dim bolFormIsLoaded As Boolean = False
 
     Dim greenStyle As New TextStyle(Brushes.Green, Nothing, Nothing)
@@ -212,9 +212,9 @@ Public Class frmLogView
 
             ' Failing after this point leaves the contents empty, and the completion handler then
             ' replaces "Loading..." with an empty log.
-            txtLogContents = ""
+            strLogContents = ""
 
-            txtLogContents = objStreamReader.ReadToEnd()
+            strLogContents = objStreamReader.ReadToEnd()
             objStreamReader.Close()
             objLogFile.Close()
         Catch ex As Exception
@@ -223,7 +223,7 @@ Public Class frmLogView
     End Sub
 
     Private Sub bgwLoadText_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bgwLoadText.RunWorkerCompleted
-        txtLog.Text = txtLogContents
+        txtLog.Text = strLogContents
         ' Shows the last entry for the active profile without disturbing the Previous/Next
         ' position.
         FindLastProfileLog(True)
