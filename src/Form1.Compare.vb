@@ -5,12 +5,6 @@ Imports System.Threading
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-#Region "Private Member Variables"
-
-    'added - 03/06/2014
-
-#End Region
-
 #Region "Private Functions"
 
     Private Sub CompareFileFromFolder2(currFile As Sync.SyncFileInfo, tmpSyncType As Integer, dteCompareSlack As Integer)

@@ -1,10 +1,6 @@
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-#Region "Windows Form Designer generated code"
-
-#End Region
-
 #Region "Enums & Classes"
 
     Public Enum SyncResult
@@ -44,11 +40,6 @@ Partial Public Class Form1
         disableCompare
         disableSync
     End Enum
-
-#End Region
-
-#Region "Props & Vars"
-
 
 #End Region
 

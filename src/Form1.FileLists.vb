@@ -1,9 +1,6 @@
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-#Region "Variables"
-
-#End Region
 #Region "Functions"
     ''' <summary>
     ''' Rebuilds both side-by-side lists from syncer.lstSyncJob using the current sort and show

@@ -6,22 +6,6 @@ Imports System.IO
 Partial Public Class Form1
     Inherits Form
 
-#Region "Vars"
-
-    'File functionality
-
-    'Sync all
-
-    'Sync key safety
-
-    'Exclusion
-
-#End Region
-
-#Region "Controls"
-
-#End Region
-
 #Region "Toolbar/profile clicks"
 
     Private Sub butProfileRename_Click(sender As Object, e As EventArgs) Handles mnuMainProfileRename.Click

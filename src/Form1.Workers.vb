@@ -5,18 +5,6 @@ Imports Microsoft.WindowsAPICodePack.Taskbar
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-#Region "Variables"
-
-    'objects
-
-    'stopwatches
-
-    'variables
-
-    'controls
-
-#End Region '#Variables
-
 #Region "Background Worker - Copy Files"
 
     ''' <summary>
