@@ -116,7 +116,7 @@ Partial Public Class Form1
         If filCount Mod intProgressProgressUpdate = 0 Then
             ' In ReportProgress, the percentage 1 marks compare progress and the user state tells
             ' which folder's pass is running.
-            bgwFileSearch.ReportProgress(1, 1)  ' For folder 2
+            bgwFileSearch.ReportProgress(1, Sync.FolderType.folder2)
         End If
 
     End Sub
@@ -221,7 +221,7 @@ Partial Public Class Form1
         ' Increase file count to display
         Interlocked.Increment(filCount)
         If filCount Mod intProgressProgressUpdate = 0 Then
-            bgwFileSearch.ReportProgress(1, 0)  ' For folder 1
+            bgwFileSearch.ReportProgress(1, Sync.FolderType.folder1)
         End If
 
     End Sub
@@ -265,7 +265,7 @@ Partial Public Class Form1
             ' AggregateException.
             Parallel.ForEach(firstNotSecond, options, Sub(currFile) CompareFileFromFolder1(currFile, tmpSyncType, dteCompareSlack))
 
-            bgwFileSearch.ReportProgress(2, 0) 'Progress bar update
+            bgwFileSearch.ReportProgress(2, Sync.FolderType.folder1) 'Progress bar update
 
             ' If the search is cancelled here, only the folder1 jobs are in lstSyncJob.
             If bgwFileSearch.CancellationPending Then Exit Sub
@@ -275,7 +275,7 @@ Partial Public Class Form1
 
             Parallel.ForEach(secondNotFirst, options, Sub(currFile) CompareFileFromFolder2(currFile, tmpSyncType, dteCompareSlack))
 
-            bgwFileSearch.ReportProgress(2, 1)
+            bgwFileSearch.ReportProgress(2, Sync.FolderType.folder2)
 
         Catch expErr As Exception
             LogText("Error comparing files - " & expErr.Message)

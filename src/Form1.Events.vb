@@ -260,10 +260,10 @@ Partial Public Class Form1
             SetStatus("Getting file list...", False, False, False)
 
             Select Case e.UserState
-                Case 0
+                Case Sync.FolderType.folder1
                     lblFolder1.Text = "Found " & Format(filCount1, "N0") & " files..."
                     Exit Sub
-                Case 1
+                Case Sync.FolderType.folder2
                     lblFolder2.Text = "Found " & Format(filCount2, "N0") & " files..."
                     Exit Sub
             End Select
@@ -271,14 +271,14 @@ Partial Public Class Form1
             SetStatus("Comparing...", False, False, False)
 
             Select Case e.UserState
-                Case 0
+                Case Sync.FolderType.folder1
                     Dim lngTotal As Long
                     lngTotal = firstNotSecond.Count
                     ' filCount 250 of 1000 gives "25%". Both operands are Double, so an empty list
                     ' yields NaN or Infinity, not an exception.
                     Dim strPercent As String = CStr(Math.Round(CDbl(filCount) / CDbl(lngTotal) * 100, 0)) & "%" 'xx%
                     lblFolder1.Text = "Comparing " & Format(filCount, "N0") & " of " & Format(lngTotal, "N0") & " files. (" & strPercent & ")..."
-                Case 1
+                Case Sync.FolderType.folder2
                     Dim lngTotal As Long
                     lngTotal = secondNotFirst.Count
                     Dim strPercent As String = CStr(Math.Round(CDbl(filCount) / CDbl(lngTotal) * 100, 0)) & "%" 'xx%

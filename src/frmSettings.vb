@@ -35,7 +35,7 @@ Public Class frmSettings
 
         ' Index 1 is "Hour(s)"; index 0 is "Minute(s)". TaskSchedCreateRepeatedTask receives the
         ' index, so the item order matters.
-        cboTaskFrequency.SelectedIndex = 1
+        cboTaskFrequency.SelectedIndex = TaskSchedFrequencyType.Hours
 
         chkLogSkipped.Checked = My.Settings.LogSkipped
         chkLogExcluded.Checked = My.Settings.LogExcluded
