@@ -1,48 +1,6 @@
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-#Region "Enums & Classes"
-
-    Public Enum SyncResult
-        resultNeutral
-        resultSuccess
-        resultErrors
-    End Enum
-
-    ''' <summary>
-    ''' The values are the SyncType option stored in each profile and the cboSyncType index.
-    ''' </summary>
-    Public Enum SyncType
-        syncTwoWay
-        syncOneWay
-        syncOneWayReversed
-    End Enum
-
-    Private Enum lstProfilesColumns As Integer
-        lstName = 0
-        lstLastRun = 1
-        lstSyncAll = 2
-        lstExclusions = 3
-        lstShadowCopy = 4
-        lstFolder1 = 5
-        lstFolder2 = 6
-    End Enum
-
-    Private Enum stopwatchType As Integer
-        FileBuild
-        FileCompare
-        FileCopy
-        FileSyncAll
-    End Enum
-
-    Private Enum buttonDisableType
-        diableNone
-        disableCompare
-        disableSync
-    End Enum
-
-#End Region
-
 #Region "Workers Temp File Functions"
 
     ''' <summary>
