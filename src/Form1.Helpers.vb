@@ -288,7 +288,7 @@ Partial Public Class Form1
         End If
 
     End Function
-    Private Sub EnableControls(Optional disableStuff As buttonDisableType = buttonDisableType.diableNone)
+    Private Sub EnableControls(Optional disableStuff As buttonDisableType = buttonDisableType.disableNone)
 
         ' Enables all controls on the form with some optional exceptions
         If Not bgwSyncAll.IsBusy Then
@@ -337,7 +337,7 @@ Partial Public Class Form1
         End If
 
     End Sub
-    Private Sub DisableControls(Optional disableStuff As buttonDisableType = buttonDisableType.diableNone)
+    Private Sub DisableControls(Optional disableStuff As buttonDisableType = buttonDisableType.disableNone)
 
         ' Disables all the form's controls selectively
         If Not bgwSyncAll.IsBusy Then

@@ -145,7 +145,7 @@ Partial Public Class Form1
         ' This runs after a normal finish and after a manual cancel, so the UI is always
         ' re-enabled and the command line exit always happens.
         bolFormIsLoaded = True
-        EnableControls(buttonDisableType.diableNone)
+        EnableControls(buttonDisableType.disableNone)
 
         'Update UI, stop timer, close program if schedule mode
         mnuMainSyncAll.Text = "Sync All"

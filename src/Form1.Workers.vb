@@ -365,7 +365,7 @@ Partial Public Class Form1
         End If
 
         'switch form find and form copy controls back on
-        EnableControls(buttonDisableType.diableNone)
+        EnableControls(buttonDisableType.disableNone)
         ' Sync-all applies to one compare-and-sync cycle only.
         bolSyncAll = False
 
@@ -503,7 +503,7 @@ Partial Public Class Form1
                     End If
 
                     'switch form find and form sync controls back on
-                    EnableControls(buttonDisableType.diableNone)
+                    EnableControls(buttonDisableType.disableNone)
                 Else
                     LogText("Error - " & Format(cmpErrors, "N0") & " problem(s) occurred during file search/compare.")
                     SetStatus(Format(cmpErrors, "N0") & " error(s) occurred during file search/compare.", True, False, False)
@@ -520,7 +520,7 @@ Partial Public Class Form1
                     End If
 
                     'switch form find and form sync controls back on
-                    EnableControls(buttonDisableType.diableNone)
+                    EnableControls(buttonDisableType.disableNone)
                     bolSyncAll = False
                 End If
 

@@ -136,7 +136,7 @@ Partial Public Class Form1
     End Enum
 
     Private Enum buttonDisableType
-        diableNone
+        disableNone
         disableCompare
         disableSync
     End Enum
