@@ -38,7 +38,6 @@ Public Class PersistForm
         _formPositionLoad(_frmForm)
         If Not skipStateLoad Then _formStateLoad(_frmForm)
         _bolIsLoaded = True
-        Return
     End Sub
 
     Public Sub SaveSettings(Optional SaveSettingsToDisk As Boolean = False)
@@ -65,7 +64,6 @@ Public Class PersistForm
             End If
         Catch ex As Exception
             MsgBox("Error saving form size for '" & theForm.Name & "': " & ex.Message, MsgBoxStyle.Exclamation)
-            Return
         End Try
     End Sub
 
@@ -88,24 +86,20 @@ Public Class PersistForm
             ' A minimised state also hides the form, and it stays hidden until something shows it
             ' again.
             If iVal = FormWindowState.Minimized Then theForm.Hide()
-            Return
 
         Catch ex As Exception
             theForm.ResumeLayout()
             MsgBox("Error loading form state for '" & theForm.Name & "': " & ex.Message, MsgBoxStyle.Exclamation)
-            Return
         End Try
     End Sub
 
     Private Sub _formStateSave(theForm As Form)
         Try
             My.Settings.Item(theForm.Name & "_WindowState") = theForm.WindowState
-            Return
 
         Catch ex As Exception
             theForm.ResumeLayout()
             MsgBox("Error saving form state for '" & theForm.Name & "': " & ex.Message, MsgBoxStyle.Exclamation)
-            Return
         End Try
     End Sub
 
@@ -149,13 +143,11 @@ Public Class PersistForm
             If theForm.Top < 0 Then theForm.Top = 0
             If theForm.Top + theForm.Height > Screen.PrimaryScreen.Bounds.Height Then theForm.Top = CInt(Screen.PrimaryScreen.Bounds.Height - theForm.Height)
 
-            Return
 
 
         Catch ex As Exception
             theForm.ResumeLayout()
             MsgBox("Error loading form size for '" & theForm.Name & "': " & ex.Message, MsgBoxStyle.Exclamation)
-            Return
         End Try
 
     End Sub
@@ -171,7 +163,6 @@ Public Class PersistForm
 
         Catch ex As Exception
             MsgBox("Error saving form position for '" & theForm.Name & "': " & ex.Message, MsgBoxStyle.Exclamation)
-            Return
         End Try
     End Sub
 
@@ -220,12 +211,10 @@ Public Class PersistForm
 
             End If
 
-            Return
 
 
         Catch ex As Exception
             MsgBox("Error loading form position for '" & theForm.Name & "': " & ex.Message, MsgBoxStyle.Exclamation)
-            Return
         End Try
     End Sub
 

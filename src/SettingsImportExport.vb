@@ -24,7 +24,6 @@ Module SettingsImportExport
             End If
         Catch ex As Exception
             LogText("Error checking for portable profiles: " & ex.Message)
-            Exit Sub
         End Try
     End Sub
 
@@ -74,7 +73,6 @@ Module SettingsImportExport
 
         Catch ex As Exception
             MsgBox("Error opening profile '" & My.Settings.Profile & "': " & vbCrLf & ex.ToString, MsgBoxStyle.Exclamation)
-            Return
 
         End Try
 
@@ -127,7 +125,6 @@ Module SettingsImportExport
 
         Catch ex As Exception
             MsgBox("Error exporting settings: " & vbCrLf & ex.Message, MsgBoxStyle.Exclamation)
-            Return
         End Try
 
     End Sub
