@@ -222,9 +222,9 @@ Partial Public Class Form1
                     ' and resets the error count without comparing. It returns before
                     ' DisableControls, so the controls stay enabled and the menu check mark is
                     ' left as it is.
-                    If mnuSyncSyncChanges.Checked And lstErrors > 0 Then
+                    If mnuSyncSyncChanges.Checked And intSyncErrors > 0 Then
                         bolAutoSyncChanges = False
-                        lstErrors = 0
+                        intSyncErrors = 0
                         'End it here, so turn off monitoring.
                         Exit Sub
                     End If

@@ -9,7 +9,7 @@ Partial Public Class Form1
 
     ''' <summary>
     ''' Runs on the worker thread and walks the sync job list once, copying, deleting or skipping
-    ''' each job. Outcomes are counted in lstSynced, lstSkipped, lstDeleted and lstErrors, which the
+    ''' each job. Outcomes are counted in intSynced, intSkipped, intDeleted and intSyncErrors, which the
     ''' completion handler reports.
     ''' </summary>
     Private Sub bgwFileCopy_DoWork(sender As Object, e As DoWorkEventArgs) Handles bgwFileCopy.DoWork
@@ -29,10 +29,10 @@ Partial Public Class Form1
         Dim bolAttributesSet As Boolean
 
         'reset counters
-        lstErrors = 0
-        lstSynced = 0
-        lstDeleted = 0
-        lstSkipped = 0
+        intSyncErrors = 0
+        intSynced = 0
+        intDeleted = 0
+        intSkipped = 0
 
         'start shadow copy service
         If bolUseShadowCopy = True Then
@@ -80,7 +80,7 @@ Partial Public Class Form1
                             Call Directory.Delete(lastDirectory, False)
                             LogText("Empty folder deleted: " & lastDirectory)
                         Catch ex As Exception
-                            lstErrors += 1
+                            intSyncErrors += 1
                             LogText("Error deleting folder " & lastDirectory & " - " & ex.Message)
                         End Try
                     End If
@@ -91,7 +91,7 @@ Partial Public Class Form1
 
                     'skipped
                     bolDirDeletePending = False
-                    lstSkipped += 1
+                    intSkipped += 1
                     If logExcluded Then
                         LogText("Skipped F" & SyncJob.FolderFrom + 1 & "-F" & SyncJob.FolderTo + 1 & " (excluded) " & SyncJob.Path)
                     End If
@@ -103,7 +103,7 @@ Partial Public Class Form1
 
                         'skipped
                         bolDirDeletePending = False
-                        lstSkipped += 1
+                        intSkipped += 1
                         LogText("Skipped (unknown) " & SyncJob.Path)
 
                     Else
@@ -188,7 +188,7 @@ Partial Public Class Form1
                             End Select
 
                             bolDirDeletePending = False
-                            lstSynced += 1
+                            intSynced += 1
 
                         Else
                             'any other sync direction, so ovewrite or just skip all files
@@ -203,11 +203,11 @@ Partial Public Class Form1
                                     ' Marks this job's folder as a removal candidate once the loop
                                     ' leaves it.
                                     bolDirDeletePending = True
-                                    lstDeleted += 1
+                                    intDeleted += 1
                                 Else
                                     'Skipped
                                     bolDirDeletePending = False
-                                    lstSkipped += 1
+                                    intSkipped += 1
                                     'only log if requested
                                     If logSkipped = True Then
                                         LogText("Skipped F" & SyncJob.FolderFrom + 1 & "-F" & SyncJob.FolderTo + 1 & " (new) " & SyncJob.Path)
@@ -220,7 +220,7 @@ Partial Public Class Form1
 
                                     'Skipped
                                     bolDirDeletePending = False
-                                    lstSkipped += 1
+                                    intSkipped += 1
                                     'only log if requested
                                     If logSkipped = True Then
                                         LogText("Skipped F" & SyncJob.FolderFrom + 1 & "-F" & SyncJob.FolderTo + 1 & " (updated) " & SyncJob.Path)
@@ -240,7 +240,7 @@ Partial Public Class Form1
                 bolDirDeletePending = False
                 'give the source back its read-only attribute
                 If bolAttributesSet = True Then File.SetAttributes(SyncJob.Source, (File.GetAttributes(SyncJob.Source) Or FileAttributes.ReadOnly))
-                lstErrors += 1
+                intSyncErrors += 1
                 LogText("Error syncing " & SyncJob.Path & " - " & ex.Message)
             End Try
 
@@ -263,7 +263,7 @@ Partial Public Class Form1
                 Call Directory.Delete(lastDirectory, False)
                 LogText("Empty folder deleted: " & lastDirectory)
             Catch ex As Exception
-                lstErrors += 1
+                intSyncErrors += 1
                 LogText("Error deleting folder " & lastDirectory & " - " & ex.Message)
             End Try
         End If
@@ -338,21 +338,21 @@ Partial Public Class Form1
         UpdateProgress(0, False)
 
         'add results (also delayed to prevent early update to status bar as a result of log function)
-        If lstErrors > 0 Or e.Cancelled Then
+        If intSyncErrors > 0 Or e.Cancelled Then
             'there were errors, or the sync was cancelled
             SetSyncResult(SyncResult.resultErrors, False)
             ' Elapsed time sums the file build, compare and copy stopwatches, so it includes the
             ' build and compare times recorded by the last compare.
-            SetStatus("Sync complete. " & Format(lstSynced, "N0") & " synced, " & Format(lstSkipped, "N0") & " skipped, " & Format(lstDeleted, "N0") & " deleted, " & Format(lstErrors, "N0") & " errors. " & ConvertMiliSeconds(stpWatchFileBuild.ElapsedMilliseconds + stpWatchCompare.ElapsedMilliseconds + stpWatchCopy.ElapsedMilliseconds) & " elapsed.", True, False, False)
-            SetProfileInfo("Last sync details: " & Format(lstSynced, "N0") & " synced, " & Format(lstSkipped, "N0") & " skipped, " & Format(lstDeleted, "N0") & " deleted, " & Format(lstErrors, "N0") & " errors. " & ConvertMiliSeconds(stpWatchFileBuild.ElapsedMilliseconds + stpWatchCompare.ElapsedMilliseconds + stpWatchCopy.ElapsedMilliseconds) & " elapsed. Folder sizes: " & ConvertBytes(lngFolder1Size) & " / " & ConvertBytes(lngFolder2Size))
+            SetStatus("Sync complete. " & Format(intSynced, "N0") & " synced, " & Format(intSkipped, "N0") & " skipped, " & Format(intDeleted, "N0") & " deleted, " & Format(intSyncErrors, "N0") & " errors. " & ConvertMiliSeconds(stpWatchFileBuild.ElapsedMilliseconds + stpWatchCompare.ElapsedMilliseconds + stpWatchCopy.ElapsedMilliseconds) & " elapsed.", True, False, False)
+            SetProfileInfo("Last sync details: " & Format(intSynced, "N0") & " synced, " & Format(intSkipped, "N0") & " skipped, " & Format(intDeleted, "N0") & " deleted, " & Format(intSyncErrors, "N0") & " errors. " & ConvertMiliSeconds(stpWatchFileBuild.ElapsedMilliseconds + stpWatchCompare.ElapsedMilliseconds + stpWatchCopy.ElapsedMilliseconds) & " elapsed. Folder sizes: " & ConvertBytes(lngFolder1Size) & " / " & ConvertBytes(lngFolder2Size))
         Else
             'success
             SetSyncResult(SyncResult.resultSuccess, False)
-            SetStatus("Sync complete. " & Format(lstSynced, "N0") & " synced, " & Format(lstSkipped, "N0") & " skipped, " & Format(lstDeleted, "N0") & " deleted, " & Format(lstErrors, "N0") & " errors. " & ConvertMiliSeconds(stpWatchFileBuild.ElapsedMilliseconds + stpWatchCompare.ElapsedMilliseconds + stpWatchCopy.ElapsedMilliseconds) & " elapsed.", False, True, False)
-            SetProfileInfo("Last sync details: " & Format(lstSynced, "N0") & " synced, " & Format(lstSkipped, "N0") & " skipped, " & Format(lstDeleted, "N0") & " deleted, " & Format(lstErrors, "N0") & " errors. " & ConvertMiliSeconds(stpWatchFileBuild.ElapsedMilliseconds + stpWatchCompare.ElapsedMilliseconds + stpWatchCopy.ElapsedMilliseconds) & " elapsed. Folder sizes: " & ConvertBytes(lngFolder1Size) & " / " & ConvertBytes(lngFolder2Size))
+            SetStatus("Sync complete. " & Format(intSynced, "N0") & " synced, " & Format(intSkipped, "N0") & " skipped, " & Format(intDeleted, "N0") & " deleted, " & Format(intSyncErrors, "N0") & " errors. " & ConvertMiliSeconds(stpWatchFileBuild.ElapsedMilliseconds + stpWatchCompare.ElapsedMilliseconds + stpWatchCopy.ElapsedMilliseconds) & " elapsed.", False, True, False)
+            SetProfileInfo("Last sync details: " & Format(intSynced, "N0") & " synced, " & Format(intSkipped, "N0") & " skipped, " & Format(intDeleted, "N0") & " deleted, " & Format(intSyncErrors, "N0") & " errors. " & ConvertMiliSeconds(stpWatchFileBuild.ElapsedMilliseconds + stpWatchCompare.ElapsedMilliseconds + stpWatchCopy.ElapsedMilliseconds) & " elapsed. Folder sizes: " & ConvertBytes(lngFolder1Size) & " / " & ConvertBytes(lngFolder2Size))
         End If
 
-        LogText("Sync complete. " & Format(lstSynced, "N0") & " synced, " & Format(lstSkipped, "N0") & " skipped, " & Format(lstDeleted, "N0") & " deleted, " & Format(lstErrors, "N0") & " errors.")
+        LogText("Sync complete. " & Format(intSynced, "N0") & " synced, " & Format(intSkipped, "N0") & " skipped, " & Format(intDeleted, "N0") & " deleted, " & Format(intSyncErrors, "N0") & " errors.")
 
         'close program on completion if commandline sent during launch
         If bolCommandLineRunAndExit = True Then

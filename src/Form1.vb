@@ -17,10 +17,10 @@ Partial Public Class Form1
     Private sortedColumn As Integer = 0 'sort by name
     Private sortedAsc As Boolean = True 'sort direction
     Private sortedProfileAsc As Boolean = True
-    Public lstErrors As Integer = 0
-    Public lstSynced As Integer = 0
-    Public lstDeleted As Integer = 0
-    Public lstSkipped As Integer = 0
+    Public intSyncErrors As Integer = 0
+    Public intSynced As Integer = 0
+    Public intDeleted As Integer = 0
+    Public intSkipped As Integer = 0
     Public cmpErrors As Integer = 0
     Private intLastSelectedProfileIndex As Integer = 0
     Public bolUseShadowCopy As Boolean = False
